@@ -150,7 +150,7 @@ Public Class pcOSVersion
 
     Public Function isRunningOn2008() As Boolean
 
-        If Me.productInfo() <> "" And Not isRunningOnVista() Then
+        If Me.productInfo() <> "Undefined" And Not isRunningOnVista() Then
             Return True
         Else
             Return False

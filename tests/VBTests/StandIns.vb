@@ -1,0 +1,52 @@
+Imports System.IO
+
+''' <summary>
+''' What the tests read back from the stand-ins: the Maildir of the SMTP server that
+''' stubs/servers.sh starts, and the folder of the program stand-in stubs/Opener.
+''' </summary>
+Public Module StandIns
+    ''' <summary>
+    ''' The AvailableVersions setting of ElsaRix.ApplicationForms. Mono's settings provider reads the
+    ''' entry program's config file, which a test run does not have, so tests set the value here.
+    ''' </summary>
+    Public Property AvailableVersionsUrl As String
+        Get
+            Return CStr(Settings("pcApplicationForms_com_elsarix_availableVersions"))
+        End Get
+        Set(ByVal value As String)
+            Settings("pcApplicationForms_com_elsarix_availableVersions") = value
+        End Set
+    End Property
+
+    Public Const AvailableVersionsStandIn As String = "http://localhost:62516/availableversions.asmx"
+
+    Private Function Settings() As System.Configuration.ApplicationSettingsBase
+        Return CType(GetType(pcAvailableVersions).Assembly.GetType("ElsaRix.ApplicationForms.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
+    End Function
+
+    Public ReadOnly MailDir As String = If(Environment.GetEnvironmentVariable("MAILDIR"), "/tmp/pcarc-maildir")
+
+    ''' <summary>The stored message whose text holds the given subject, or Nothing.</summary>
+    Public Function MailWithSubject(ByVal subject As String) As String
+        Dim folder As String = Path.Combine(MailDir, "new")
+        If Not Directory.Exists(folder) Then Return Nothing
+        Return Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).FirstOrDefault(Function(m) m.Contains("Subject: " & subject))
+    End Function
+
+    ''' <summary>
+    ''' Puts a fresh opener folder first on PATH and links each address to the recorder, as
+    ''' README says; returns the folder, whose opened.txt lists what was opened.
+    ''' </summary>
+    Public Function OpenerFor(ByVal ParamArray addresses() As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "opener-" & Guid.NewGuid.ToString("N"))
+        Dim recorder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "Opener", "record"))
+        For Each address As String In addresses
+            Dim link As String = (folder & "/" & address).Replace("//", "/")
+            Directory.CreateDirectory(Path.GetDirectoryName(link))
+            Process.Start(New ProcessStartInfo("ln", "-s """ & recorder & """ """ & link & """") With {.UseShellExecute = False}).WaitForExit()
+        Next
+        Environment.SetEnvironmentVariable("OPENER_DIR", folder)
+        Environment.SetEnvironmentVariable("PATH", folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return folder
+    End Function
+End Module
