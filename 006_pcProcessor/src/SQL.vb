@@ -134,6 +134,13 @@ Public Module SQL
     Public Function sBuildConnectionString() As String
         Return sBuildConnectionString(sCurrentDatabase)
     End Function
+    ''' <summary>
+    ''' The OleDb connection string for the Jet (Access) database file at that path, the form whose
+    ''' date literals sBuildDBDate writes.
+    ''' </summary>
+    Public Function sBuildConnectionString(ByVal database As String) As String
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & database
+    End Function
     Public Function sBuildDBDate(ByVal dbDate As Date) As String
         ' Nothing is Date.MinValue here. The result is the bare SQL word NULL.
         If dbDate = Nothing Then

@@ -18,6 +18,21 @@ Public Module StandIns
         End Set
     End Property
 
+    Private registryFolder As String
+
+    ''' <summary>
+    ''' Points Mono's registry at a fresh folder, and the clinical system stand-in at its sample.
+    ''' Mono reads MONO_REGISTRY_PATH at its first registry access, so every test that reaches the
+    ''' registry calls this first.
+    ''' </summary>
+    Public Sub UseFreshRegistry()
+        If registryFolder Is Nothing Then
+            registryFolder = Path.Combine(Path.GetTempPath(), "registry-" & Guid.NewGuid.ToString("N"))
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", registryFolder)
+            Environment.SetEnvironmentVariable("CLINICAL_SYSTEM_DATA", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "clinical-system.xml"))
+        End If
+    End Sub
+
     Public Const AvailableVersionsStandIn As String = "http://localhost:62516/availableversions.asmx"
 
     Private Function Settings() As System.Configuration.ApplicationSettingsBase
