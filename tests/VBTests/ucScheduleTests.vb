@@ -1,0 +1,88 @@
+Imports System.IO
+
+Public Class ucScheduleTests
+    Public Sub New()
+        Environment.SetEnvironmentVariable("TASK_SCHEDULER_FOLDER", Path.Combine(Path.GetTempPath(), "tasks-" & Guid.NewGuid.ToString("N")))
+    End Sub
+
+    ''' <summary>Runs the action, filling and confirming frmUser when it shows.</summary>
+    Private Sub AnsweringUser(ByVal action As Action, ByVal password As String, ByVal confirm As String)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf form Is ucSchedule.frmUser AndAlso form.Visible Then
+                                               form.Controls.Find("efAccount", True)(0).Text = "CLINIC\scheduler"
+                                               form.Controls.Find("efPassword", True)(0).Text = password
+                                               form.Controls.Find("efConfirmPassword", True)(0).Text = confirm
+                                               form.Controls.OfType(Of Button).First.PerformClick()
+                                           End If
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
+    Private Function Schedule(ByVal host As Form) As ucSchedule.ucSchedule
+        Dim control As New ucSchedule.ucSchedule With {.TaskName = "pc Appointment Checker", .TaskApplicationName = "pcAppointmentCheckerConsole.exe", .TaskComment = "Overnight report", .TaskCreator = "clinic", .TaskWorkingDirectory = "/opt/checker"}
+        host.Controls.Add(control)
+        host.Show()
+        Return control
+    End Function
+
+    <Fact>
+    Public Sub EnablingCreatesTheTaskAndANewControlLoadsIt()
+        Using host As New Form
+            Dim control As ucSchedule.ucSchedule = Schedule(host)
+            Dim enable As CheckBox = control.Controls.Find("ckEnableSchedule", True).OfType(Of CheckBox).Single
+            AnsweringUser(Sub() enable.Checked = True, "secret", "secret")
+        End Using
+
+        Dim task As TaskScheduler.Task = New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker")
+        Assert.Equal("pcAppointmentCheckerConsole.exe", task.ApplicationName)
+        Assert.Equal("Overnight report", task.Comment)
+        Assert.Equal("clinic", task.Creator)
+        Assert.Equal("/opt/checker", task.WorkingDirectory)
+        Assert.Equal("CLINIC\scheduler", task.AccountName)
+        Assert.Equal("At 8:30 every day", task.Triggers(0).ToString)
+
+        Using host As New Form
+            Dim changes As Integer = 0
+            Dim control As ucSchedule.ucSchedule = Schedule(host)
+            AddHandler control.OptionsChanged, Sub() changes += 1
+            Dim enable As CheckBox = control.Controls.Find("ckEnableSchedule", True).OfType(Of CheckBox).Single
+            Assert.True(enable.Checked)
+            Assert.Equal("Overnight report", control.Controls.Find("efComments", True)(0).Text)
+            Assert.Equal("CLINIC\scheduler", control.Controls.Find("efAccount", True)(0).Text)
+            Assert.Equal("At 8:30 every day", control.Controls.Find("lblSchedule", True)(0).Text)
+            Assert.Equal(task.NextRunTime.ToString, control.Controls.Find("lblNextRunTime", True)(0).Text)
+            Assert.Equal(0, changes)
+
+            enable.Checked = False
+            control.saveTaskSettings()
+            Assert.Equal(TaskScheduler.TaskFlags.Disabled, New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker").Flags)
+            enable.Checked = True
+            control.saveTaskSettings()
+            Assert.Equal(0, CInt(New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker").Flags))
+            Assert.Equal(2, changes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub frmUserKeepsOpenUntilThePasswordsMatch()
+        Using user As New ucSchedule.frmUser
+            user.Show()
+            user.Controls.Find("efPassword", True)(0).Text = "one"
+            user.Controls.Find("efConfirmPassword", True)(0).Text = "two"
+            Dim shown As List(Of String) = Answering(Sub() user.Controls.OfType(Of Button).First.PerformClick())
+            Assert.Equal({"Passwords don't match. Try again."}, shown)
+            Assert.True(user.Visible)
+            Assert.Null(user.Account)
+            user.Controls.Find("efConfirmPassword", True)(0).Text = "one"
+            user.Controls.OfType(Of Button).First.PerformClick()
+            Assert.False(user.Visible)
+            Assert.Equal("one", user.Password)
+            Assert.EndsWith("\" & Environment.UserName, user.Account)
+        End Using
+    End Sub
+End Class
