@@ -42,8 +42,8 @@ Public Class frmSchedule
                 grMonthly.Visible = False
                 cbFreqency.SelectedItem = "Daily"
 
-                ' The hour and minute are not zero-padded: a start of 9:05 gives the text "#9:5#".
-                DateTimePicker1.Text = "#" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour.ToString() & ":" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute.ToString() & "#"
+                ' The start time is written in the long time format that the Time picker reads.
+                DateTimePicker1.Text = TimeSerial(CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour, CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute, 0).ToLongTimeString
                 upDailyFreq.Text = CType(m_schedule.Item(0), TaskScheduler.DailyTrigger).DaysInterval.ToString
 
             Case "WeeklyTrigger"
@@ -51,7 +51,7 @@ Public Class frmSchedule
                 grWeekly.Visible = True
                 grMonthly.Visible = False
 
-                DateTimePicker1.Text = "#" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour.ToString() & ":" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute.ToString() & "#"
+                DateTimePicker1.Text = TimeSerial(CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour, CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute, 0).ToLongTimeString
                 cbFreqency.SelectedItem = "Weekly"
 
                 upWeekFreq.Text = CType(m_schedule.Item(0), TaskScheduler.WeeklyTrigger).WeeksInterval.ToString
@@ -69,7 +69,7 @@ Public Class frmSchedule
                 grWeekly.Visible = False
                 grMonthly.Visible = True
 
-                DateTimePicker1.Text = "#" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour.ToString() & ":" & CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute.ToString() & "#"
+                DateTimePicker1.Text = TimeSerial(CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartHour, CType(m_schedule.Item(0), TaskScheduler.StartableTrigger).StartMinute, 0).ToLongTimeString
                 cbFreqency.SelectedItem = "Monthly"
         End Select
 

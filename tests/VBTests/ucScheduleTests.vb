@@ -68,6 +68,45 @@ Public Class ucScheduleTests
         End Using
     End Sub
 
+    Private Function DailyTask() As TaskScheduler.Task
+        Dim task As TaskScheduler.Task = New TaskScheduler.ScheduledTasks().CreateTask("pc Appointment Checker")
+        task.Triggers.Add(New TaskScheduler.DailyTrigger(8, 30, 1))
+        Return task
+    End Function
+
+    Private Function Check(ByVal form As Form, ByVal name As String) As CheckBox
+        Return form.Controls.Find(name, True).OfType(Of CheckBox).Single
+    End Function
+
+    <Fact>
+    Public Sub frmScheduleReplacesTheTriggerWithTheWeeklyOne()
+        Using schedule As New ucSchedule.frmSchedule With {.Task = DailyTask()}
+            schedule.Show()
+            Dim frequency As ComboBox = schedule.Controls.Find("cbFreqency", True).OfType(Of ComboBox).Single
+            Assert.Equal("Daily", frequency.SelectedItem)
+            Assert.Equal(New TimeSpan(8, 30, 0), schedule.Controls.Find("DateTimePicker1", True).OfType(Of DateTimePicker).Single.Value.TimeOfDay)
+            frequency.SelectedItem = "Weekly"
+            Check(schedule, "ckMonday").Checked = True
+            Check(schedule, "ckThursday").Checked = True
+            schedule.Controls.Find("pbOK", True).OfType(Of Button).Single.PerformClick()
+        End Using
+        Dim saved As TaskScheduler.Task = New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker")
+        Assert.Single(saved.Triggers)
+        Assert.Equal(TaskScheduler.DaysOfTheWeek._Monday Or TaskScheduler.DaysOfTheWeek._Thursday, CType(saved.Triggers(0), TaskScheduler.WeeklyTrigger).WeekDays)
+    End Sub
+
+    <Fact>
+    Public Sub frmScheduleRefusesAWeekWithNoDay()
+        Using schedule As New ucSchedule.frmSchedule With {.Task = DailyTask()}
+            schedule.Show()
+            schedule.Controls.Find("cbFreqency", True).OfType(Of ComboBox).Single.SelectedItem = "Weekly"
+            Dim shown As List(Of String) = Answering(Sub() schedule.Controls.Find("pbOK", True).OfType(Of Button).Single.PerformClick())
+            Assert.Equal({"Invalid weekly task. Ensure one or more days are checked."}, shown)
+            Assert.True(schedule.Visible)
+        End Using
+        Assert.Empty(New TaskScheduler.ScheduledTasks().GetTaskNames())
+    End Sub
+
     <Fact>
     Public Sub frmUserKeepsOpenUntilThePasswordsMatch()
         Using user As New ucSchedule.frmUser
