@@ -64,4 +64,17 @@ Public Module StandIns
         Environment.SetEnvironmentVariable("PATH", folder & ":" & Environment.GetEnvironmentVariable("PATH"))
         Return folder
     End Function
+
+    ''' <summary>
+    ''' What the recorder in that opener folder was asked to open, once it holds that many lines or five
+    ''' seconds have passed: Process.Start does not wait for the program it starts.
+    ''' </summary>
+    Public Function Opened(ByVal folder As String, ByVal count As Integer) As String()
+        Dim log As String = Path.Combine(folder, "opened.txt")
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do While waited.ElapsedMilliseconds < 5000 AndAlso (Not File.Exists(log) OrElse File.ReadAllLines(log).Length < count)
+            Threading.Thread.Sleep(50)
+        Loop
+        Return If(File.Exists(log), File.ReadAllLines(log), {})
+    End Function
 End Module

@@ -60,6 +60,6 @@ Public Class pcAboutTests
         Assert.True(File.Exists(diagnostics))
         Assert.StartsWith("A diagnostic file has been created.", shown(0))
         Assert.Equal("Please attach a copy of the Diagnostics file for support on this product.", shown(1))
-        Assert.Equal({"http://www.ContosoSoftware.example", mail, "msinfo32.exe"}, File.ReadAllLines(Path.Combine(opener, "opened.txt")))
+        Assert.Equal({"http://www.ContosoSoftware.example", mail, "msinfo32.exe"}.OrderBy(Function(a) a), Opened(opener, 3).OrderBy(Function(a) a))
     End Sub
 End Class
