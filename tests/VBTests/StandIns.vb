@@ -41,12 +41,19 @@ Public Module StandIns
 
     Public ReadOnly MailDir As String = If(Environment.GetEnvironmentVariable("MAILDIR"), "/tmp/pcarc-maildir")
 
-    ''' <summary>The stored message whose text holds the given subject, or Nothing.</summary>
-    Public Function MailWithSubject(ByVal subject As String) As String
+    ''' <summary>The stored message with the given subject (and text), or Nothing.</summary>
+    Public Function MailWithSubject(ByVal subject As String, Optional ByVal containing As String = "") As String
         Dim folder As String = Path.Combine(MailDir, "new")
         If Not Directory.Exists(folder) Then Return Nothing
-        Return Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).FirstOrDefault(Function(m) m.Contains("Subject: " & subject))
+        Return Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).FirstOrDefault(Function(m) m.Contains("Subject: " & subject) AndAlso m.Contains(containing))
     End Function
+
+    ''' <summary>
+    ''' The product and version that ElsaRix.ApplicationForms shows as Application.ProductName and
+    ''' ProductVersion: under a test host Mono names them after the calling assembly.
+    ''' </summary>
+    Public ReadOnly FormsProduct As String = GetType(pcAbout).Assembly.GetCustomAttributes(GetType(System.Reflection.AssemblyProductAttribute), False).Cast(Of System.Reflection.AssemblyProductAttribute).Single.Product
+    Public ReadOnly FormsVersion As String = GetType(pcAbout).Assembly.GetCustomAttributes(GetType(System.Reflection.AssemblyInformationalVersionAttribute), False).Cast(Of System.Reflection.AssemblyInformationalVersionAttribute).Single.InformationalVersion
 
     ''' <summary>
     ''' Puts a fresh opener folder first on PATH and links each address to the recorder, as

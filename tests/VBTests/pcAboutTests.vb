@@ -44,10 +44,7 @@ Public Class pcAboutTests
 
     <Fact>
     Public Sub TheAboutBoxButtonsAndLinksReachTheirPrograms()
-        ' Under a test host Mono names the product and version after the calling assembly.
-        Dim forms As System.Reflection.Assembly = GetType(pcAbout).Assembly
-        Dim mail As String = "mailto:Support@ContosoSoftware.example?subject=Support for: " & forms.GetCustomAttributes(GetType(System.Reflection.AssemblyProductAttribute), False).Cast(Of System.Reflection.AssemblyProductAttribute).Single.Product &
-            " - " & forms.GetCustomAttributes(GetType(System.Reflection.AssemblyInformationalVersionAttribute), False).Cast(Of System.Reflection.AssemblyInformationalVersionAttribute).Single.InformationalVersion
+        Dim mail As String = "mailto:Support@ContosoSoftware.example?subject=Support for: " & FormsProduct & " - " & FormsVersion
         Dim opener As String = OpenerFor("http://www.ContosoSoftware.example", mail, "msinfo32.exe")
         Dim diagnostics As String = Application.ExecutablePath & ".Diagnostics"
         File.Delete(diagnostics)
