@@ -43,6 +43,24 @@ Public Module MessageBoxes
         Return texts
     End Function
 
+    ''' <summary>
+    ''' Whether Application.Exit was called since the last look: under Mono its quit message ends the
+    ''' next modal loop at once, so a probe dialog that closes itself after half a second ends sooner.
+    ''' Looking consumes that message, so later dialogs run as usual.
+    ''' </summary>
+    Public Function ExitWasRequested() As Boolean
+        Dim timedOut As Boolean = False
+        Using probe As New Form, timer As New Timer With {.Interval = 500}
+            AddHandler timer.Tick, Sub()
+                                       timedOut = True
+                                       probe.Close()
+                                   End Sub
+            timer.Start()
+            probe.ShowDialog()
+        End Using
+        Return Not timedOut
+    End Function
+
     ''' <summary>The control of that name on the form, wherever it sits.</summary>
     Public Function Find(Of T As Control)(ByVal form As Control, ByVal name As String) As T
         Return form.Controls.Find(name, True).OfType(Of T).Single

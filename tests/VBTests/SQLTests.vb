@@ -1,4 +1,4 @@
-Imports System.Drawing
+
 
 Public Class SQLTests
     <Fact>
