@@ -111,6 +111,9 @@ namespace pcAppointmentReferralChecker
                 {
                     Interaction.MsgBox("Installation Date has been corrupted. Unable to start application please reinstall.", MsgBoxStyle.Critical, "Corrupt settings");
                     Application.Exit();
+                    // Exit only asks the message loop to end; without this return the load would go
+                    // on to the trial check with the defaults.
+                    return;
                 }
                 else
                 {
@@ -165,8 +168,10 @@ namespace pcAppointmentReferralChecker
                     }
                     else
                     {
-                        // reregister application
-                        RegisterApplication();
+                        // reregister application: the splash has already offered registration
+                        // and, on Cancel, asked the program to exit; a second dialog here would
+                        // swallow that request under Mono and leave the program running unseen.
+                        return;
                     }
                     // update user name and licence key
                     pcProcessor.processor.m_username = m_splash.UserName;
@@ -224,7 +229,10 @@ namespace pcAppointmentReferralChecker
                 if ((pcProcessor.processor.m_istrial == true) && (DateTime.Compare(DateTime.Now, new DateTime(2009, 8, 30)) > 0))
                 {
                     Interaction.MsgBox("This trial application has expired.\r\nPlease contact ElsaRix Pty Ltd for a new version.", MsgBoxStyle.OkOnly, null);
-                    Close();
+                    // Exit rather than Close: the splash keeps this form disabled for a while and
+                    // Mono ignores Close on a disabled form, and after Cancel in the registration the
+                    // form is already closing.
+                    Application.Exit();
                 }
 
                 // load customised window settings

@@ -1,8 +1,9 @@
 // Stand-in for the wrapper of the Windows task scheduler, with only the members the suite calls.
 // Each saved task is a file in the folder named by the environment variable
-// TASK_SCHEDULER_FOLDER; the next run time is worked out from the first trigger; no task is run.
+// TASK_SCHEDULER_FOLDER, else by the app setting TaskSchedulerFolder; the next run time is worked out from the first trigger; no task is run.
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
@@ -17,7 +18,8 @@ namespace TaskScheduler
 
     public class ScheduledTasks
     {
-        internal static string Folder => Directory.CreateDirectory(Environment.GetEnvironmentVariable("TASK_SCHEDULER_FOLDER")).FullName;
+        internal static string Folder =>
+            Directory.CreateDirectory(Environment.GetEnvironmentVariable("TASK_SCHEDULER_FOLDER") ?? ConfigurationManager.AppSettings["TaskSchedulerFolder"]).FullName;
 
         public string[] GetTaskNames() => Directory.GetFiles(Folder, "*.job").Select(Path.GetFileName).ToArray();
 

@@ -22,6 +22,20 @@ namespace CSharpTests
             Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", RegistryFolder);
         }
 
+        /// <summary>
+        /// Points the clinical system and task scheduler stand-ins (a fresh task folder) and the
+        /// AvailableVersions setting at this machine's stand-ins, as the program's config file does:
+        /// Mono's settings provider reads the entry program's config file, which a test run lacks.
+        /// </summary>
+        public static void UseStandIns()
+        {
+            Environment.SetEnvironmentVariable("CLINICAL_SYSTEM_DATA", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "clinical-system.xml"));
+            Environment.SetEnvironmentVariable("TASK_SCHEDULER_FOLDER", Path.Combine(Path.GetTempPath(), "tasks-" + Guid.NewGuid().ToString("N")));
+            var settings = (System.Configuration.ApplicationSettingsBase)typeof(ElsaRix.ApplicationForms.pcAbout).Assembly
+                .GetType("ElsaRix.ApplicationForms.My.MySettings").GetProperty("Default").GetValue(null);
+            settings["pcApplicationForms_com_elsarix_availableVersions"] = "http://localhost:62516/availableversions.asmx";
+        }
+
         /// <summary>The product's settings key, emptied.</summary>
         public static RegistryKey FreshSettings(string subKey = "ApplicationSettings")
         {
