@@ -5,24 +5,6 @@ Public Class ucScheduleTests
         Environment.SetEnvironmentVariable("TASK_SCHEDULER_FOLDER", Path.Combine(Path.GetTempPath(), "tasks-" & Guid.NewGuid.ToString("N")))
     End Sub
 
-    ''' <summary>Runs the action, filling and confirming frmUser when it shows.</summary>
-    Private Sub AnsweringUser(ByVal action As Action, ByVal password As String, ByVal confirm As String)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                           If TypeOf form Is ucSchedule.frmUser AndAlso form.Visible Then
-                                               form.Controls.Find("efAccount", True)(0).Text = "CLINIC\scheduler"
-                                               form.Controls.Find("efPassword", True)(0).Text = password
-                                               form.Controls.Find("efConfirmPassword", True)(0).Text = confirm
-                                               form.Controls.OfType(Of Button).First.PerformClick()
-                                           End If
-                                       Next
-                                   End Sub
-            timer.Start()
-            action()
-        End Using
-    End Sub
-
     Private Function Schedule(ByVal host As Form) As ucSchedule.ucSchedule
         Dim control As New ucSchedule.ucSchedule With {.TaskName = "pc Appointment Checker", .TaskApplicationName = "pcAppointmentCheckerConsole.exe", .TaskComment = "Overnight report", .TaskCreator = "clinic", .TaskWorkingDirectory = "/opt/checker"}
         host.Controls.Add(control)
@@ -35,7 +17,14 @@ Public Class ucScheduleTests
         Using host As New Form
             Dim control As ucSchedule.ucSchedule = Schedule(host)
             Dim enable As CheckBox = control.Controls.Find("ckEnableSchedule", True).OfType(Of CheckBox).Single
-            AnsweringUser(Sub() enable.Checked = True, "secret", "secret")
+            Handling(Sub() enable.Checked = True,
+                     Sub(form)
+                         If Not TypeOf form Is ucSchedule.frmUser Then Return
+                         Find(Of TextBox)(form, "efAccount").Text = "CLINIC\scheduler"
+                         Find(Of TextBox)(form, "efPassword").Text = "secret"
+                         Find(Of TextBox)(form, "efConfirmPassword").Text = "secret"
+                         form.Controls.OfType(Of Button).First.PerformClick()
+                     End Sub)
         End Using
 
         Dim task As TaskScheduler.Task = New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker")
