@@ -65,10 +65,10 @@ Public Class pcEmail
         isValidEmailAddress = InStr(1, strCheck, "@") <= 0
         If Not isValidEmailAddress Then Exit Function
         ' efChr is the domain after its first dot and strCheck becomes the label before it:
-        ' "mail.example.com" gives "example.com" and "mail". A trailing dot, as in "a@b.", fails
-        ' at the next check.
+        ' "mail.example.com" gives "example.com" and "mail". A domain without a dot, as in
+        ' "a@localhost", or a trailing dot, as in "a@b.", fails at the next check.
         efChr = Right$(strCheck, Len(strCheck) - InStr(1, strCheck, "."))
-        isValidEmailAddress = (Len(efChr) > 0 And (InStr(1, strCheck, ".") < Len(strCheck)))
+        isValidEmailAddress = (Len(efChr) > 0 And InStr(1, strCheck, ".") > 0 And (InStr(1, strCheck, ".") < Len(strCheck)))
         If Not isValidEmailAddress Then Exit Function
         'Subdomains
         strCheck = Left$(strCheck, Len(strCheck) - Len(efChr) - 1)

@@ -290,7 +290,7 @@ Public Class pcSplash
         availableVersion = GetLatestWebVersion(ProductName)
 
         ' "N/A" means no web version could be found.
-        If (availableVersion <> "N/A") AndAlso ProductVersion <= availableVersion Then
+        If (availableVersion <> "N/A") AndAlso ProductVersion < availableVersion Then
             ' Appends to the label's existing text.
             Me.lblUpgradeVersion.Text &= " (Version " & availableVersion & " available for download)"
         End If
@@ -309,7 +309,7 @@ Public Class pcSplash
         ' Paints the splash now, before the modal message box below blocks painting.
         Me.Refresh()
 
-        If Not availableVersion = "N/A" And CStr(ProductVersion) <= CStr(availableVersion) Then
+        If Not availableVersion = "N/A" And CStr(ProductVersion) < CStr(availableVersion) Then
             MsgBox("A newer version (" & availableVersion & ") is available for downloading", MsgBoxStyle.Information, "Upgrade available")
         End If
 

@@ -28,6 +28,7 @@ Public Class pcTabControl
         Dim l As Integer
         Dim tempTab As System.Windows.Forms.TabPage
         Dim temp As Integer
+        Dim selectedBefore As System.Windows.Forms.TabPage = Me.SelectedTab
 
         'before insert -- current selected tab
         '    should be current selected tab after insert
@@ -68,6 +69,7 @@ Public Class pcTabControl
                 Me.TabPages.Add(tempTab)
             Next l
         End If
+        If selectedBefore IsNot Nothing Then Me.SelectedTab = selectedBefore
 
     End Sub
 

@@ -186,6 +186,7 @@ Public Class pcTrial
             m_isTrial = False
             c_License = New pcLicence(UserName, LicenceKey)
             c_License.ApplicationName = m_applicationName
+            c_License.MachineName = m_MachineName
 
             If c_License.isValidKey Then
                 m_isRegistered = True

@@ -13,6 +13,7 @@ Public Class pcEmailTests
         Assert.False(mail.isValidEmailAddress("@clinic.example"))
         Assert.False(mail.isValidEmailAddress("a@.example"))
         Assert.False(mail.isValidEmailAddress("a@clinic."))
+        Assert.False(mail.isValidEmailAddress("doc@localhost"))
         Assert.False(mail.isValidEmailAddress(""))
     End Sub
 End Class

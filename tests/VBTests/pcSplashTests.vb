@@ -51,6 +51,11 @@ Public Class pcSplashTests
             plain.MainProgramIsReady()
             Assert.False(plain.Visible)
             Assert.True(main.Enabled)
+
+            Dim current As pcSplash = Splash(Date.Now, "")
+            Assert.Empty(Answering(Sub() current.ShowSplash(main, "1.1.0.0", "pc Appointment Referral Checker", "Licenced to Example Clinic")))
+            Assert.DoesNotContain("available", Find(Of Label)(current, "lblUpgradeVersion").Text)
+            current.MainProgramIsReady()
         End Using
     End Sub
     <Fact>

@@ -25,6 +25,18 @@ Public Class pcTabControlTests
     End Sub
 
     <Fact>
+    Public Sub InsertTabAtKeepsTheSelectedTab()
+        Dim control As pcTabControl = Tabs("A", "B", "C")
+        Using host As New Form
+            host.Controls.Add(control)
+            host.Show()
+            control.InsertTabAt(New TabPage("D") With {.Name = "D"}, -1)
+            Assert.Equal("D,A,B,C", Order(control))
+            Assert.Equal("A", control.SelectedTab.Name)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OnlyTheSelectedTabKeepsItsShortcuts()
         Dim control As pcTabControl = Tabs("A", "B")
         Dim save As New Button With {.Name = "pbSave", .Text = "&Save"}
