@@ -141,10 +141,10 @@ namespace pcAppointmentReferralChecker
                     m_splash.IsFixedTrialDate = false;
                     m_splash.TrialPeriod = 30;
                     m_splash.UserName = pcProcessor.processor.m_username;
-                    // The splash receives the purchase link on its own, while the registration
-                    // dialog gets it joined to the web host.
+                    // The splash receives the purchase link joined to the web host, as the
+                    // registration dialog does.
                     m_splash.LicenceKey = pcProcessor.processor.m_LicenceKey;
-                    m_splash.PurchaseLink = m_purchaselink;
+                    m_splash.PurchaseLink = pcProcessor.processor.m_wwwHost + m_purchaselink;
                     m_splash.ApplicationName = Application.ProductName;
                     m_splash.ShowSplash(this, Application.ProductVersion, "pc Appointment Referral Checker", true);
                     // The splash outcome decides the licence state. A trial sets the trial flag, a
@@ -231,7 +231,9 @@ namespace pcAppointmentReferralChecker
                     Interaction.MsgBox("This trial application has expired.\r\nPlease contact ElsaRix Pty Ltd for a new version.", MsgBoxStyle.OkOnly, null);
                     // Exit rather than Close: the splash keeps this form disabled for a while and
                     // Mono ignores Close on a disabled form, and after Cancel in the registration the
-                    // form is already closing.
+                    // form is already closing. Nothing the user edited is at stake, so the exit
+                    // asks no save question that could cancel it.
+                    m_settingsChanged = false;
                     Application.Exit();
                 }
 

@@ -15,7 +15,7 @@ namespace CSharpTests
     {
         const string ProductKey = @"Software\ElsaRix\pc Appointment Referral Checker";
         frmMain main;
-        string splashDetails;
+        string splashDetails, splashVersion, purchaseLink;
         readonly Dictionary<string, object> onClosing = new Dictionary<string, object>();
 
         public SettingsProgramTests()
@@ -52,9 +52,17 @@ namespace CSharpTests
             return Dialogs.Handling(() => Application.Run(main), form =>
             {
                 if (form is ElsaRix.ApplicationForms.pcSplash)
+                {
                     splashDetails = Dialogs.Find<Label>(form, "lblLicenceDetails").Text;
+                    splashVersion = Dialogs.Find<Label>(form, "lblVersion").Text;
+                }
                 if (form is ElsaRix.ApplicationForms.pcRegisterApplication)
+                {
+                    LinkLabel purchase = Dialogs.Find<LinkLabel>(form, "llPurchaseLink");
+                    purchaseLink = (string)purchase.Links[0].LinkData;
+                    VBTests.MessageBoxes.ClickLink(purchase);
                     Dialogs.Find<Button>(form, "pbCancel").PerformClick();
+                }
             }, answers);
         }
 
@@ -77,10 +85,12 @@ namespace CSharpTests
                 settings.SetValue("SendEmail", true);
             }
 
-            List<string> shown = Start("OK", "OK", "No");
+            List<string> shown = Start("OK", "OK", "Cancel");
 
             Assert.Equal("Trial: 30 day(s) left. Expires " + DateTime.Now.AddDays(30).ToShortDateString(), splashDetails);
-            Assert.Equal(new[] { "A newer version (1.1.0.0) is available for downloading", "This trial application has expired.\r\nPlease contact ElsaRix Pty Ltd for a new version.", "Do you wish to save your settings?" }, shown);
+            Assert.Equal("Version 1.0.0", splashVersion);
+            Assert.Equal(new[] { "A newer version (1.1.0.0) is available for downloading", "This trial application has expired.\r\nPlease contact ElsaRix Pty Ltd for a new version." }, shown);
+            Assert.False(main.Visible);
             Assert.Equal("21", onClosing["days"]);
             Assert.Equal("5", onClosing["highlight"]);
             Assert.Equal(ColorTranslator.FromHtml("#ff0000"), onClosing["colour"]);
@@ -114,8 +124,12 @@ namespace CSharpTests
                 settings.SetValue("UserName", "Example Clinic");
                 settings.SetValue("LicenceKey", "ABCD-EFGH-IJKL-MNOP");
             }
+            string purchase = "http://www.elsaRix.com/pcappointments/purchase.htm?comp=" + Environment.MachineName;
+            string opener = VBTests.StandIns.OpenerFor(purchase);
             List<string> shown = Start();
             Assert.Equal("Trial expired", splashDetails);
+            Assert.Equal(purchase, purchaseLink + "?comp=" + Environment.MachineName);
+            Assert.Equal(new[] { purchase }, VBTests.StandIns.Opened(opener, 1));
             Assert.Contains("Your trial period has expired. You must purchase a licence to continue using this product", shown);
             Assert.False(main.Visible);
             using (RegistryKey settings = Registry.LocalMachine.OpenSubKey(ProductKey + @"\ApplicationSettings"))
