@@ -21,7 +21,7 @@ namespace CSharpTests
                 settings.SetValue("HighlightDays", "7");
                 settings.SetValue("HighlightColour", "#ff0000");
                 settings.SetValue("48HourHighlightColour", "#00ff00");
-                settings.SetValue("OmitPractitioners", "A1/B2/");
+                settings.SetValue("OmitPractitioners", "B2/");
                 settings.SetValue("SendEmail", sendEmail);
                 settings.SetValue("SMTPServer", "localhost");
                 settings.SetValue("From", "clinic@example.com");
@@ -32,28 +32,46 @@ namespace CSharpTests
             }
         }
 
+        /// <summary>The text SQLite keeps for the time that many days after today's midnight.</summary>
+        static string At(double days) => "'" + DateTime.Today.AddDays(days).ToString("yyyy-MM-dd HH:mm:ss") + "'";
+
         [Fact]
-        public void TheOvernightReportIsWrittenAndMailed()
+        public void TheOvernightReportListsTheAppointmentsWithoutAValidReferralAndIsMailed()
         {
             string subject = "Overnight " + Guid.NewGuid().ToString("N");
             Settings(true, subject);
             string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
+            VBTests.StandIns.MakeDatabase(folder,
+                "INSERT INTO DOCTOR VALUES (1, 'A1', 'Y'), (2, 'B2', 'Y'), (3, 'C3', 'Y'), (4, 'D4', 'N');" +
+                "INSERT INTO APPT VALUES ('Ann', " + At(1.4) + ", " + At(0) + ", 'desk', 1, 3, 'UR1', 0), ('Bob', " + At(5.4) + ", " + At(0) + ", 'desk', 2, 3, 'UR2', 0)," +
+                " ('Cal', " + At(4) + ", " + At(0) + ", 'desk', 3, 1, 'UR3', 0), ('Dee', " + At(3) + ", " + At(0) + ", 'desk', 4, 1, 'UR4', 64), ('Eve', " + At(3) + ", " + At(0) + ", 'desk', 5, 1, 'UR5', 96)," +
+                " ('Fay', " + At(3) + ", " + At(0) + ", 'desk', 6, 4, 'UR6', 0), ('Gus', " + At(3) + ", " + At(0) + ", 'desk', 7, 2, 'UR7', 0), ('Hal', " + At(20) + ", " + At(0) + ", 'desk', 8, 3, 'UR8', 0)," +
+                " ('Ivy', " + At(12.4) + ", " + At(-3) + ", 'desk', 9, 3, 'UR9', 0);" +
+                "INSERT INTO REF_HIST (RefID, PatientNo, Name, RefToDate, RefToDr, RefType) VALUES (1, 2, 'Dr Gail Grant', " + At(-10) + ", 'C3', 1), (2, 3, 'Dr Gail Grant', " + At(30) + ", 'A1', 1);");
             StandIns.Run(folder, "pcAppointmentCheckerConsole.exe");
 
             string page = File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.htm"));
             Assert.Contains(".RowWarning { color: #ff0000; }", page);
             Assert.Contains(".TwoDayHighlightFooter { color: #00ff00; }", page);
-            Assert.Contains("MDW version: 3.12.1 Database: CLINIC-SERVER\\HCN</p>", page);
+            Assert.Contains("MDW version: 3.12.1 Database: clinical-system.db</p>", page);
             Assert.Contains("Version: 1.0.0.0 (Version 1.1.0.0 available for download)</p>", page);
             Assert.Contains("Registered to: Example Clinic Key: ABCD-EFGH-IJKL-MNOP</p>", page);
             Assert.Contains("Appointments for the next 14 days. Until", page);
-            Assert.Contains("Practitioners omitted: A1, B2</p>", page);
+            Assert.Contains("Practitioners omitted: B2</p>", page);
             Assert.DoesNotContain("<!--runDate-->", page);
-            Assert.Contains("<span class=\"ErrorText\">" + Environment.NewLine + "OleDb is not implemented.", page);
+            Assert.Contains("<td class='TwoDayRowWarning'>Ann&nbsp;", page);
+            Assert.Contains("<td class='TwoDayRowWarning'>No current referrals to C3 exist for this patient.</td>" + Environment.NewLine + "<td class='TwoDayRowWarning'></td>", page);
+            Assert.Contains("<td class='RowWarning'>Bob&nbsp;", page);
+            Assert.Contains("<td class='RowWarning'>" + DateTime.Today.AddDays(-10).ToShortDateString() + " (Expired)</td>" + Environment.NewLine + "<td class='RowWarning'>Dr Gail Grant</td>", page);
+            Assert.Contains("<td class='Row'>Ivy&nbsp;", page);
+            foreach (string left in new[] { "Cal", "Dee", "Eve", "Fay", "Gus", "Hal" })
+                Assert.DoesNotContain(">" + left + "&nbsp;", page);
+            Assert.Contains("Patients without a valid referral: 3</p>", page);
+            int prior = page.IndexOf("Appointments made prior to yesterday.");
+            Assert.True(prior > 0 && prior == page.LastIndexOf("Appointments made prior to yesterday."));
+            Assert.DoesNotContain("<span class=\"ErrorText\">", page);
             Assert.EndsWith("End of Report</p>" + Environment.NewLine + " </body>  </html>" + Environment.NewLine, page);
-            string log = File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.txt"));
-            Assert.Contains("* Error *\tOleDb is not implemented.\tReported in: \"produceReport\"", log);
-            Assert.Contains("\t3.12.1", log);
+            Assert.Contains("\t3.12.1", File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.txt")));
 
             string mail = StandIns.MailWithSubject(subject);
             Assert.NotNull(mail);

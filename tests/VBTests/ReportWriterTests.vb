@@ -82,7 +82,7 @@ Public Class ReportWriterTests
         Assert.Contains(".TwoDayHighlightFooter { color: #00ff00; }", html)
         Assert.DoesNotContain("<!--runDate-->", html)
         Assert.DoesNotContain("<!--runStart-->", html)
-        Assert.Contains("MDW version: 3.12.1 Database: CLINIC-SERVER\HCN</p>", html)
+        Assert.Contains("MDW version: 3.12.1 Database: clinical-system.db</p>", html)
         Assert.Contains("Version: 1.0.0.0 (Version 1.1.0.0 available for download)</p>", html)
         Assert.Contains("Registered to: Example Clinic Key: ABCD</p>", html)
         Assert.Contains("Appointments for the next 14 days. Until " & Format(Date.Now.AddDays(14), "d") & "</p>", html)

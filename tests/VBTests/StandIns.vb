@@ -33,6 +33,19 @@ Public Module StandIns
         End If
     End Sub
 
+    ''' <summary>
+    ''' Makes the clinical system's database, clinical-system.db, in that folder as README says: the
+    ''' OLE DB stand-in's schema.sql, then the rows given, through Debian's sqlite3.
+    ''' </summary>
+    Public Sub MakeDatabase(ByVal folder As String, ByVal rows As String)
+        Dim sqlite As New ProcessStartInfo("sqlite3", "clinical-system.db") With {.WorkingDirectory = folder, .UseShellExecute = False, .RedirectStandardInput = True}
+        Using run As Process = Process.Start(sqlite)
+            run.StandardInput.Write(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")) & rows)
+            run.StandardInput.Close()
+            run.WaitForExit()
+        End Using
+    End Sub
+
     Public Const AvailableVersionsStandIn As String = "http://localhost:62516/availableversions.asmx"
 
     Private Function Settings() As System.Configuration.ApplicationSettingsBase
