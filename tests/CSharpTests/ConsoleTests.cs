@@ -73,7 +73,7 @@ namespace CSharpTests
             Assert.EndsWith("End of Report</p>" + Environment.NewLine + " </body>  </html>" + Environment.NewLine, page);
             Assert.Contains("\t3.12.1", File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.txt")));
 
-            string mail = StandIns.MailWithSubject(subject);
+            string mail = VBTests.StandIns.MailWithSubject(subject);
             Assert.NotNull(mail);
             Assert.Contains("X-MailFrom: clinic@example.com", mail);
             Assert.Contains("X-RcptTo: doctor@example.com, nurse@example.com, office@example.com", mail);
@@ -88,7 +88,7 @@ namespace CSharpTests
             string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
             StandIns.Run(folder, "pcAppointmentCheckerConsole.exe");
             Assert.True(File.Exists(Path.Combine(folder, "pc Appointment Checker Results.htm")));
-            Assert.Null(StandIns.MailWithSubject(subject));
+            Assert.Null(VBTests.StandIns.MailWithSubject(subject));
         }
 
         static string OpenReport()

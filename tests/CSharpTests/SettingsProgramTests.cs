@@ -7,6 +7,7 @@ using System.Windows.Forms;
 using Microsoft.Win32;
 using Xunit;
 using pcAppointmentReferralChecker;
+using MessageBoxes = VBTests.MessageBoxes;
 
 namespace CSharpTests
 {
@@ -49,19 +50,19 @@ namespace CSharpTests
                 onClosing["omitted"] = main.UcPractitioner1.SelectedPractitionersAsString();
                 onClosing["task"] = main.UcSchedule1.TaskName + "|" + main.UcSchedule1.TaskApplicationName + "|" + main.UcSchedule1.TaskWorkingDirectory;
             };
-            return Dialogs.Handling(() => Application.Run(main), form =>
+            return MessageBoxes.Handling(() => Application.Run(main), form =>
             {
                 if (form is ElsaRix.ApplicationForms.pcSplash)
                 {
-                    splashDetails = Dialogs.Find<Label>(form, "lblLicenceDetails").Text;
-                    splashVersion = Dialogs.Find<Label>(form, "lblVersion").Text;
+                    splashDetails = MessageBoxes.Find<Label>(form, "lblLicenceDetails").Text;
+                    splashVersion = MessageBoxes.Find<Label>(form, "lblVersion").Text;
                 }
                 if (form is ElsaRix.ApplicationForms.pcRegisterApplication)
                 {
-                    LinkLabel purchase = Dialogs.Find<LinkLabel>(form, "llPurchaseLink");
+                    LinkLabel purchase = MessageBoxes.Find<LinkLabel>(form, "llPurchaseLink");
                     purchaseLink = (string)purchase.Links[0].LinkData;
-                    VBTests.MessageBoxes.ClickLink(purchase);
-                    Dialogs.Find<Button>(form, "pbCancel").PerformClick();
+                    MessageBoxes.ClickLink(purchase);
+                    MessageBoxes.Find<Button>(form, "pbCancel").PerformClick();
                 }
             }, answers);
         }

@@ -1,20 +1,18 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Linq;
 using Microsoft.Win32;
 
 namespace CSharpTests
 {
     /// <summary>
     /// What the tests need of the stand-ins: a fresh registry folder for this test run (Mono reads
-    /// MONO_REGISTRY_PATH at its first registry access), the settings key, the Maildir of the SMTP
-    /// server that stubs/servers.sh starts, and the programs run under mono as their users run them.
+    /// MONO_REGISTRY_PATH at its first registry access), the settings key and the programs run under
+    /// mono as their users run them.
     /// </summary>
     static class StandIns
     {
         public static readonly string RegistryFolder = Path.Combine(Path.GetTempPath(), "registry-" + Guid.NewGuid().ToString("N"));
-        public static readonly string MailDir = Environment.GetEnvironmentVariable("MAILDIR") ?? "/tmp/pcarc-maildir";
         public static readonly string Root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."));
 
         static StandIns()
@@ -66,13 +64,6 @@ namespace CSharpTests
                 run.WaitForExit();
                 return output;
             }
-        }
-
-        /// <summary>The stored message whose text holds the given subject, or null.</summary>
-        public static string MailWithSubject(string subject)
-        {
-            string folder = Path.Combine(MailDir, "new");
-            return Directory.Exists(folder) ? Directory.GetFiles(folder).Select(File.ReadAllText).FirstOrDefault(m => m.Contains("Subject: " + subject)) : null;
         }
     }
 }
