@@ -32,6 +32,13 @@ Public Class ucPractitioner
             Return m_CofigurationID
         End Get
         Set(ByVal Value As Integer)
+            ' The constructor listed configuration 0; another configuration is listed anew.
+            If Value <> m_CofigurationID Then
+                clbPractitioner.Items.Clear()
+                For Each dr As DataRow In New HCN.HCN().getPractitionerDataSet(Value).Tables(0).Rows
+                    clbPractitioner.Items.Add(dr("Practitioner") + " - " + dr("Name"))
+                Next
+            End If
             m_CofigurationID = Value
         End Set
     End Property
@@ -51,8 +58,7 @@ Public Class ucPractitioner
             Exit Sub
         End If
 
-        ' Without this, Split would yield a trailing empty entry, which StartsWith would match to
-        ' the first item.
+        ' Without this, Split would yield a trailing empty entry.
         If SelectedPractioners.EndsWith("/") Then
             SelectedPractioners = SelectedPractioners.Substring(0, SelectedPractioners.Length - 1)
         End If
@@ -68,8 +74,8 @@ Public Class ucPractitioner
     Private Function findPractitioner(ByVal practioner As String)
         For Each itm In clbPractitioner.Items
             Dim str As String = itm
-            ' This is a prefix match, so the first item in list order wins.
-            If str.StartsWith(practioner) Then
+            ' The code is matched with its " - " separator, so "D4" does not find "D40 - x".
+            If str.StartsWith(practioner + " - ") Then
                 Return clbPractitioner.Items.IndexOf(str)
             End If
         Next

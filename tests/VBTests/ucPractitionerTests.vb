@@ -16,4 +16,18 @@ Public Class ucPractitionerTests
             Assert.Equal("A1/B2/", practitioners.SelectedPractitionersAsString)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ListsTheConfigurationSetAfterCreationAndTicksTheWholeCode()
+        UseFreshRegistry()
+        Using host As New Form
+            Dim practitioners As New ucPractitioner.ucPractitioner With {.ConfgurationId = 1}
+            host.Controls.Add(practitioners)
+            host.Show()
+            Dim list As CheckedListBox = practitioners.Controls.OfType(Of CheckedListBox).Single
+            Assert.Equal({"D40 - Dr Dina Drew", "D4 - Dr Dan Dunn"}, list.Items.Cast(Of String))
+            practitioners.SelectPractioners("D4/")
+            Assert.Equal("D4/", practitioners.SelectedPractitionersAsString)
+        End Using
+    End Sub
 End Class
