@@ -29,8 +29,9 @@ Public Class pcAbout
 
     Private Sub pcAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         UcAbout1.wwwHost = m_wwwHost
-        ' Load runs inside ShowDialog, so this fills the control again with this application's
-        ' name and version and empty licence details.
+        ' Load runs inside ShowDialog. ucAbout keeps the details it was given first, so this fills
+        ' it with this application's name and version and empty licence details only when the
+        ' form was shown without ShowAboutBox.
         ShowAboutBox(Me.ParentForm, Application.ProductVersion, Application.ProductName, "")
     End Sub
 

@@ -162,6 +162,7 @@ Public Class pcDiagnostics
                 printKey(RegKey, fs, location)
             Next
         End If
+        Key.Close()
 
     End Sub
 End Class

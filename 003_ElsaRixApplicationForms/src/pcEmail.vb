@@ -124,6 +124,9 @@ Public Class pcEmail
                 smtpClient = New SmtpClient
             End If
             smtpClient.Send(message)
+            ' Disposing the message releases its attachment file too.
+            message.Dispose()
+            smtpClient.Dispose()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
             Err.Raise(2002, "Send Email", "Error sending email. " & ex.Message)

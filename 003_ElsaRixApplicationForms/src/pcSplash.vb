@@ -289,8 +289,8 @@ Public Class pcSplash
 
         availableVersion = GetLatestWebVersion(ProductName)
 
-        ' "N/A" means no web version could be found.
-        If (availableVersion <> "N/A") AndAlso ProductVersion < availableVersion Then
+        ' "N/A" means no web version could be found. Versions compare part by part as numbers.
+        If (availableVersion <> "N/A") AndAlso New Version(ProductVersion) < New Version(availableVersion) Then
             ' Appends to the label's existing text.
             Me.lblUpgradeVersion.Text &= " (Version " & availableVersion & " available for download)"
         End If
@@ -309,7 +309,7 @@ Public Class pcSplash
         ' Paints the splash now, before the modal message box below blocks painting.
         Me.Refresh()
 
-        If Not availableVersion = "N/A" And CStr(ProductVersion) < CStr(availableVersion) Then
+        If Not availableVersion = "N/A" AndAlso New Version(ProductVersion) < New Version(availableVersion) Then
             MsgBox("A newer version (" & availableVersion & ") is available for downloading", MsgBoxStyle.Information, "Upgrade available")
         End If
 
@@ -383,7 +383,7 @@ Public Class pcSplash
 
     Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
         Dim OSVersion As pcOSVersion = New pcOSVersion()
-        Dim panel As Panel = New Panel()
+        Dim panel As Panel
         Dim bg As Brush
 
         If Not OSVersion.isTerminalServicesSession Then
@@ -392,6 +392,7 @@ Public Class pcSplash
             bg = GetGradienBrush(bgp, Color.FromKnownColor(KnownColor.Highlight), Color.FromKnownColor(KnownColor.White))
 
             e.Graphics.FillRectangle(bg, bgp)
+            bg.Dispose()
         End If
     End Sub
 
@@ -431,6 +432,7 @@ Public Class pcSplash
                     form.Height = CInt(regKey.GetValue(form.Name & "-Height"))
                 End If
             End If
+            regKey.Close()
         Catch ex As Exception
             'Dont to anythig just fail gracefully
         End Try
@@ -455,6 +457,7 @@ Public Class pcSplash
                     regKey.SetValue(form.Name & "-Width", CInt(form.Width).ToString())
                     regKey.SetValue(form.Name & "-Height", CInt(form.Height).ToString())
                 End If
+                regKey.Close()
             Catch ex As Exception
                 'Dont to anythig just fail gracefully
             End Try

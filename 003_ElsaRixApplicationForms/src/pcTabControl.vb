@@ -128,16 +128,19 @@ Public Class pcTabControl
             'reset the last tab to the new tab
             lastTab = Me.SelectedTab
 
-            'iterate through the current tab and add the shortcut key
-            For Each currControl In lastTab.Controls
-                sOriginalCaption = CStr(shortcutLookup.Item(currControl.Name))
-                If sOriginalCaption Is Nothing Then
-                    'leave alone
-                Else
-                    'restore the caption with the current underlined character
-                    currControl.Text = sOriginalCaption
-                End If
-            Next
+            'iterate through the current tab and add the shortcut key; with every tab removed
+            'none is selected
+            If lastTab IsNot Nothing Then
+                For Each currControl In lastTab.Controls
+                    sOriginalCaption = CStr(shortcutLookup.Item(currControl.Name))
+                    If sOriginalCaption Is Nothing Then
+                        'leave alone
+                    Else
+                        'restore the caption with the current underlined character
+                        currControl.Text = sOriginalCaption
+                    End If
+                Next
+            End If
 
 
         End If

@@ -63,9 +63,11 @@ Public Class pcViewDiagnostics
             Me.pbOK.Enabled = True
             MsgBox("Your log has been queued for emailing to ElsaRix support.", MsgBoxStyle.OkOnly, "Log emailed")
         Catch ex As Exception
-            ' Every failure is reported as error 2002, and the original exception's message is not
-            ' passed on.
-            Err.Raise(2002, "Send Email", "Error sending email.")
+            ' Every failure is reported as error 2002 with the original exception's message, and
+            ' the buttons are enabled again.
+            Me.pbEmailLog.Enabled = True
+            Me.pbOK.Enabled = True
+            Err.Raise(2002, "Send Email", "Error sending email. " & ex.Message)
         End Try
 
 

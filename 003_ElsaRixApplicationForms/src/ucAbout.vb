@@ -192,10 +192,11 @@ Public Class ucAbout
 
             ' Check to see if there is a new version on the website
             latestWebVers = GetLatestWebVersion(CStr(ProductName))
-            ' "N/A" from the version lookup means no download notice is added.
+            ' "N/A" from the version lookup means no download notice is added. Versions compare
+            ' part by part as numbers.
             If latestWebVers = "N/A" Then
                 ' No need to display anything on the form
-            ElseIf ProductVersion < latestWebVers Then
+            ElseIf New Version(CStr(ProductVersion)) < New Version(latestWebVers) Then
                 lblVersion.Text = lblVersion.Text & " (Version " & latestWebVers & " available for download)"
             End If
 

@@ -35,11 +35,12 @@ Public Class pcAboutTests
         Assert.Equal("Key: ABCD-EFGH", labels("lblLicenceKey"))
         Assert.Equal(AppDomain.CurrentDomain.GetAssemblies().Length, assemblies)
 
-        ShownAbout("1.0.0.0", "pc Appointment Checker Tools", Sub(about)
-                                                                   labels("lblVersion") = Find(Of Label)(about, "lblVersion").Text
-                                                                   Find(Of Button)(about, "pbOk").PerformClick()
-                                                               End Sub)
-        Assert.Equal("Version 1.0.0.0", labels("lblVersion"))
+        ' 0.10 is newer than the web's 0.9.
+        ShownAbout("0.10.0.0", "pc Appointment Checker Tools", Sub(about)
+                                                                    labels("lblVersion") = Find(Of Label)(about, "lblVersion").Text
+                                                                    Find(Of Button)(about, "pbOk").PerformClick()
+                                                                End Sub)
+        Assert.Equal("Version 0.10.0.0", labels("lblVersion"))
     End Sub
 
     <Fact>

@@ -52,10 +52,13 @@ Public Class pcSplashTests
             Assert.False(plain.Visible)
             Assert.True(main.Enabled)
 
-            Dim current As pcSplash = Splash(Date.Now, "")
-            Assert.Empty(Answering(Sub() current.ShowSplash(main, "1.1.0.0", "pc Appointment Referral Checker", "Licenced to Example Clinic")))
-            Assert.DoesNotContain("available", Find(Of Label)(current, "lblUpgradeVersion").Text)
-            current.MainProgramIsReady()
+            ' The running version is the web's, or newer by a part of more digits (0.10 after 0.9).
+            For Each running As String() In {New String() {"1.1.0.0", "pc Appointment Referral Checker"}, New String() {"0.10.0.0", "pc Appointment Checker Tools"}}
+                Dim current As pcSplash = Splash(Date.Now, "")
+                Assert.Empty(Answering(Sub() current.ShowSplash(main, running(0), running(1), "Licenced to Example Clinic")))
+                Assert.DoesNotContain("available", Find(Of Label)(current, "lblUpgradeVersion").Text)
+                current.MainProgramIsReady()
+            Next
         End Using
     End Sub
     <Fact>

@@ -58,6 +58,8 @@ Public Class pcTabControlTests
             control.SelectedIndex = 0
             Assert.Equal("&Save", save.Text)
             Assert.Equal("Send", send.Text)
+            control.TabPages.Clear()
+            Assert.Null(control.SelectedTab)
         End Using
     End Sub
 End Class
