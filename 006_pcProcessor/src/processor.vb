@@ -153,6 +153,7 @@ Public Module processor
                 End If
 
                 regkey.SetValue(valueName, valueSetting)
+                regkey.Close()
             End If
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -184,13 +185,13 @@ Public Module processor
             ' This second read replaces the values from UserName and LicKey, including with
             ' Nothing when LicenceKey is absent.
             GetApplicationSetting("ApplicationSettings", "LicenceKey", m_LicenceKey)
-            ' If the subkey exists but the value does not, Nothing comes back, so m_ReportDays
-            ' becomes 0 rather than 14.
-            GetApplicationSetting("ApplicationSettings", "AppointmentDays", m_ReportDays)
-            GetApplicationSetting("ApplicationSettings", "HighlightDays", m_HighlightDays)
-            GetApplicationSetting("ApplicationSettings", "HighlightColour", m_HighlightColour)
-            GetApplicationSetting("ApplicationSettings", "48HourHighlightColour", m_48HourHighlightColour)
-            GetApplicationSetting("ApplicationSettings", "OmitPractitioners", m_OmitPractitioners)
+            ' If the subkey exists but the value does not, the report settings keep their
+            ' defaults, so m_ReportDays stays 14.
+            GetApplicationSetting("ApplicationSettings", "AppointmentDays", m_ReportDays, m_ReportDays)
+            GetApplicationSetting("ApplicationSettings", "HighlightDays", m_HighlightDays, m_HighlightDays)
+            GetApplicationSetting("ApplicationSettings", "HighlightColour", m_HighlightColour, m_HighlightColour)
+            GetApplicationSetting("ApplicationSettings", "48HourHighlightColour", m_48HourHighlightColour, m_48HourHighlightColour)
+            GetApplicationSetting("ApplicationSettings", "OmitPractitioners", m_OmitPractitioners, m_OmitPractitioners)
             ' A missing timestamp or hash returns False before m_installDate is set.
             If tstamp Is Nothing Or tstamphash Is Nothing Then Return False
             ' The timestamp is held as an OLE Automation date: whole days plus the fraction of a
@@ -205,7 +206,7 @@ Public Module processor
         End Try
     End Function
 
-    Public Sub GetApplicationSetting(ByVal SubKey As String, ByVal valueName As String, ByRef valueSetting As Object)
+    Public Sub GetApplicationSetting(ByVal SubKey As String, ByVal valueName As String, ByRef valueSetting As Object, Optional ByVal defaultSetting As Object = Nothing)
         Try
             Dim regkey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\ElsaRix\pc Appointment Referral Checker\" & SubKey)
             ' A missing subkey is created and valueSetting is left unchanged, so the caller's
@@ -217,11 +218,13 @@ Public Module processor
                 End If
             Else
                 Dim ValueSettingString As Object = regkey.GetValue(valueName)
+                ' An absent value gives the caller's default, Nothing when none is passed.
                 If IsNothing(ValueSettingString) Then
-                    valueSetting = Nothing
+                    valueSetting = defaultSetting
                 Else
                     valueSetting = ValueSettingString
                 End If
+                regkey.Close()
             End If
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -235,6 +238,7 @@ Public Module processor
 
             Dim regkey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\ElsaRix\pc Appointment Referral Checker\" & SubKey)
             If IsNothing(regkey) Then Return False
+            regkey.Close()
             Return True
         Catch ex As Exception
             ExceptionManager.Publish(ex)
@@ -302,9 +306,10 @@ Public Module processor
         AddReportEntry(sr, hr, BackupReport, "CheckMDWBackup", mdwInfo.MDDbPath, 2, False, , , "hcnDB")
         VersionAvailable = GetLatestWebVersion("pc Appointment Referral Checker")
         myVersionnumber = myVersion(applicationName)
-        ' When the web check gives "N/A", no version entry is written.
+        ' When the web check gives "N/A", no version entry is written. Versions compare part by
+        ' part as numbers; an unknown version of this program ("") counts as older.
         If VersionAvailable <> "N/A" Then
-            If myVersion(applicationName) < VersionAvailable Then
+            If myVersionnumber = "" OrElse New Version(myVersionnumber) < New Version(VersionAvailable) Then
                 myVersionnumber = myVersionnumber & " (Version " & VersionAvailable & " available for download)"
                 AddReportEntry(sr, hr, BackupReport, "Processor", myVersionnumber, 0, False, , , "version")
             Else
@@ -361,7 +366,7 @@ Public Module processor
         ' index.
         addHTMLReportEntry(hr, BackupReport, Creator, ReportText, level, fError, InsertAtStart, tracing, _
                            Bookmark, style, isHTMLCode)
-        OutputToFile(BackupReport, sr)
+        OutputToFile(BackupReport, sr, InsertAtStart)
 
     End Sub
     Public Sub SendMailOneAttachment(ByVal From As String, ByVal sendTo As String, ByVal Subject As String, _
@@ -396,6 +401,9 @@ Public Module processor
                 client = New System.Net.Mail.SmtpClient()
             End If
             client.Send(message)
+            ' Disposing the message releases its attachment file too.
+            message.Dispose()
+            client.Dispose()
         Catch ex As Exception
             ExceptionManager.Publish(ex)
             Err.Raise(2002, "Send Email", "Error sending email. " & ex.Message)
@@ -444,9 +452,9 @@ Public Module processor
             If InsertAtStart Then
                 ' With InsertAtStart the new entry sits at index 0, so the text is taken from
                 ' there.
-                DateText = ((BackupReport.Item(0)).ToString).Remove(BackupReport.Item(currentHtmlline).ToString.IndexOf(vbTab))
+                DateText = ((BackupReport.Item(0)).ToString).Remove(BackupReport.Item(0).ToString.IndexOf(vbTab))
 
-                EntryText = BackupReport.Item(0).ToString.Substring(BackupReport.Item(currentHtmlline).ToString.IndexOf(vbTab))
+                EntryText = BackupReport.Item(0).ToString.Substring(BackupReport.Item(0).ToString.IndexOf(vbTab))
             Else
                 ' The time stamp is everything before the first tab; EntryText keeps that tab and
                 ' the rest.
@@ -576,13 +584,14 @@ Public Module processor
         OpenHTMLFile(sr)
 
     End Sub
-    Public Sub OutputToFile(ByVal body As ArrayList, ByVal sr As StreamWriter)
-        ' This index assumes exactly one new BackupReport item per call and writes only that item.
+    Public Sub OutputToFile(ByVal body As ArrayList, ByVal sr As StreamWriter, Optional ByVal InsertAtStart As Boolean = False)
+        ' This index assumes exactly one new BackupReport item per call and writes only that item,
+        ' which InsertAtStart puts at index 0.
         ' Flushing after each line keeps the text log complete up to the last entry if the run
         ' stops.
         Static currentLine As Integer
         Try
-            sr.WriteLine(body(currentLine))
+            sr.WriteLine(body(If(InsertAtStart, 0, currentLine)))
 
             currentLine = currentLine + 1
 

@@ -85,9 +85,11 @@ namespace CSharpTests
         {
             string subject = "Not sent " + Guid.NewGuid().ToString("N");
             Settings(false, subject);
+            using (var settings = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"Software\ElsaRix\pc Appointment Referral Checker\ApplicationSettings", true))
+                settings.DeleteValue("OmitPractitioners");
             string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
             StandIns.Run(folder, "pcAppointmentCheckerConsole.exe");
-            Assert.True(File.Exists(Path.Combine(folder, "pc Appointment Checker Results.htm")));
+            Assert.Contains("Practitioners omitted: </p>", File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.htm")));
             Assert.Null(VBTests.StandIns.MailWithSubject(subject));
         }
 
