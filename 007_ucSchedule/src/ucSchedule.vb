@@ -109,6 +109,8 @@ Public Class ucSchedule
             ' Create a schedule task object and get the enabled tasks.
             Dim taskScheduleUtility As New ScheduledTasks
             Dim tasks As String() = taskScheduleUtility.GetTaskNames()
+            ' An empty TaskName means the product name, which createNewTask gives the task.
+            If m_TaskName = "" Then m_TaskName = System.Windows.Forms.Application.ProductName
 
             ' Are there any enabled tasks?
             Dim sTaskName As String
@@ -128,7 +130,7 @@ Public Class ucSchedule
                 ' so the name is checked again here and a non-matching task is dropped.
                 If m_CurrentTask.Name = m_TaskName Then
                     ' Is this task enabled or disabled?
-                    If m_CurrentTask.Flags <> CType(TaskFlags.Disabled, TaskFlags) Then
+                    If (m_CurrentTask.Flags And TaskFlags.Disabled) = 0 Then
                         ' Setting Checked raises ckEnableSchedule_CheckedChanged with
                         ' m_CurrentTask already found, so the handler adjusts flags rather than
                         ' creating a task.
@@ -160,18 +162,21 @@ Public Class ucSchedule
     End Sub
 
     Private Sub pbSchedule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbSchedule.Click
+        ' The Schedule Form shows the task's first trigger, so it needs a task with one.
+        If IsNothing(m_CurrentTask) OrElse m_CurrentTask.Triggers.Count = 0 Then Exit Sub
 
         ' First show the Schedule Form.
         Dim taskScheduleForm As New frmSchedule
         taskScheduleForm.StartPosition = FormStartPosition.CenterParent
         taskScheduleForm.Task = m_CurrentTask
         taskScheduleForm.ShowDialog(Me)
+        taskScheduleForm.Dispose()
 
         ' Display the schedule in the textbox
         lblSchedule.Text = m_CurrentTask.Triggers.Item(0).ToString()
 
         ' Is this task enabled or disabled?
-        If m_CurrentTask.Flags <> CType(TaskFlags.Disabled, TaskFlags) Then
+        If (m_CurrentTask.Flags And TaskFlags.Disabled) = 0 Then
             lblNextRunTime.Text = m_CurrentTask.NextRunTime.ToLongTimeString & " " & m_CurrentTask.NextRunTime.ToShortDateString
         Else
             ' Clear the next run time field if the task is disabled.
@@ -185,7 +190,7 @@ Public Class ucSchedule
     Private Sub efComments_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles efComments.TextChanged
         optionsHaveChanged()
         ' The comment changes only in memory until saveTaskSettings or createNewTask calls Save.
-        m_CurrentTask.Comment = efComments.Text
+        If Not IsNothing(m_CurrentTask) Then m_CurrentTask.Comment = efComments.Text
 
     End Sub
 
@@ -229,6 +234,7 @@ Public Class ucSchedule
             Else
                 m_CurrentTask.SetAccountInformation(userForm.Account, userForm.Password)
             End If
+            userForm.Dispose()
 
             ' Set the properties of the task.
             m_CurrentTask.IdleWaitDeadlineMinutes = 20
@@ -249,6 +255,9 @@ Public Class ucSchedule
 
         Catch ex As Exception
             ExceptionManager.Publish(ex)
+            ' No task was made: the box is cleared again, which disables the settings.
+            m_CurrentTask = Nothing
+            ckEnableSchedule.Checked = False
         End Try
 
     End Sub
@@ -352,8 +361,9 @@ Public Class ucSchedule
     Private Sub ckEnableSchedule_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckEnableSchedule.CheckedChanged
         ' Enable/Disable the event.
         If IsNothing(m_CurrentTask) Then
-            ' Create the task if it doesn't exist yet.
-            createNewTask()
+            ' Create the task if it doesn't exist yet; clearing the box after a failed creation
+            ' creates none.
+            If ckEnableSchedule.Checked Then createNewTask()
         Else
             If ckEnableSchedule.Checked Then
                 ' Xor only clears the Disabled bit because this check confirms it is set; without

@@ -1,6 +1,7 @@
 // Stand-in for the wrapper of the Windows task scheduler, with only the members the suite calls.
 // Each saved task is a file in the folder named by the environment variable
-// TASK_SCHEDULER_FOLDER, else by the app setting TaskSchedulerFolder; the next run time is worked out from the first trigger; no task is run.
+// TASK_SCHEDULER_FOLDER, else by the app setting TaskSchedulerFolder; a task that exists can't be
+// created again; the next run time is worked out from the first trigger; no task is run.
 using System;
 using System.Collections.Generic;
 using System.Configuration;
@@ -29,7 +30,8 @@ namespace TaskScheduler
             return File.Exists(file) ? Task.Load(file) : null;
         }
 
-        public Task CreateTask(string name) => new Task(name);
+        public Task CreateTask(string name) =>
+            File.Exists(Path.Combine(Folder, name + ".job")) ? throw new ArgumentException("The task " + name + " already exists.") : new Task(name);
     }
 
     public class Task

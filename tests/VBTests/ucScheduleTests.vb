@@ -5,26 +5,33 @@ Public Class ucScheduleTests
         Environment.SetEnvironmentVariable("TASK_SCHEDULER_FOLDER", Path.Combine(Path.GetTempPath(), "tasks-" & Guid.NewGuid.ToString("N")))
     End Sub
 
-    Private Function Schedule(ByVal host As Form) As ucSchedule.ucSchedule
-        Dim control As New ucSchedule.ucSchedule With {.TaskName = "pc Appointment Checker", .TaskApplicationName = "pcAppointmentCheckerConsole.exe", .TaskComment = "Overnight report", .TaskCreator = "clinic", .TaskWorkingDirectory = "/opt/checker"}
+    Private Function Schedule(ByVal host As Form, Optional ByVal taskName As String = "pc Appointment Checker") As ucSchedule.ucSchedule
+        Dim control As New ucSchedule.ucSchedule With {.TaskName = taskName, .TaskApplicationName = "pcAppointmentCheckerConsole.exe", .TaskComment = "Overnight report", .TaskCreator = "clinic", .TaskWorkingDirectory = "/opt/checker"}
         host.Controls.Add(control)
         host.Show()
         Return control
     End Function
 
+    Private Function EnableBox(ByVal control As ucSchedule.ucSchedule) As CheckBox
+        Return control.Controls.Find("ckEnableSchedule", True).OfType(Of CheckBox).Single
+    End Function
+
+    ''' <summary>Checks the box, answering the account dialog that creating the task shows.</summary>
+    Private Sub CheckAnsweringTheAccount(ByVal enable As CheckBox)
+        Handling(Sub() enable.Checked = True,
+                 Sub(form)
+                     If Not TypeOf form Is ucSchedule.frmUser Then Return
+                     Find(Of TextBox)(form, "efAccount").Text = "CLINIC\scheduler"
+                     Find(Of TextBox)(form, "efPassword").Text = "secret"
+                     Find(Of TextBox)(form, "efConfirmPassword").Text = "secret"
+                     form.Controls.OfType(Of Button).First.PerformClick()
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub EnablingCreatesTheTaskAndANewControlLoadsIt()
         Using host As New Form
-            Dim control As ucSchedule.ucSchedule = Schedule(host)
-            Dim enable As CheckBox = control.Controls.Find("ckEnableSchedule", True).OfType(Of CheckBox).Single
-            Handling(Sub() enable.Checked = True,
-                     Sub(form)
-                         If Not TypeOf form Is ucSchedule.frmUser Then Return
-                         Find(Of TextBox)(form, "efAccount").Text = "CLINIC\scheduler"
-                         Find(Of TextBox)(form, "efPassword").Text = "secret"
-                         Find(Of TextBox)(form, "efConfirmPassword").Text = "secret"
-                         form.Controls.OfType(Of Button).First.PerformClick()
-                     End Sub)
+            CheckAnsweringTheAccount(EnableBox(Schedule(host)))
         End Using
 
         Dim task As TaskScheduler.Task = New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker")
@@ -54,6 +61,52 @@ Public Class ucScheduleTests
             control.saveTaskSettings()
             Assert.Equal(0, CInt(New TaskScheduler.ScheduledTasks().OpenTask("pc Appointment Checker").Flags))
             Assert.Equal(2, changes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUnnamedTaskIsFoundAgainUnderTheProductName()
+        Using host As New Form
+            CheckAnsweringTheAccount(EnableBox(Schedule(host, "")))
+        End Using
+        Assert.Single(New TaskScheduler.ScheduledTasks().GetTaskNames())
+        Using host As New Form
+            Assert.True(EnableBox(Schedule(host, "")).Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFailedCreationClearsTheBoxAndLeavesNothingToEdit()
+        Using host As New Form
+            Dim control As ucSchedule.ucSchedule = Schedule(host)
+            ' Another program makes the task meanwhile, so creating it fails.
+            DailyTask().Save()
+            Dim enable As CheckBox = EnableBox(control)
+            enable.Checked = True
+            Assert.False(enable.Checked)
+            Dim comments As Control = control.Controls.Find("efComments", True)(0)
+            Assert.False(comments.Enabled)
+            Assert.False(control.Controls.Find("pbSchedule", True)(0).Enabled)
+            comments.Text = "Edited"
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADisabledTaskWithOtherFlagsLoadsUncheckedAndOneWithoutTriggersOpensNoSchedule()
+        Dim task As TaskScheduler.Task = DailyTask()
+        task.Flags = TaskScheduler.TaskFlags.Disabled Or CType(1, TaskScheduler.TaskFlags)
+        task.Save()
+        Using host As New Form
+            Assert.False(EnableBox(Schedule(host)).Checked)
+        End Using
+
+        task.Flags = CType(1, TaskScheduler.TaskFlags)
+        task.Triggers.Clear()
+        task.Save()
+        Using host As New Form
+            Dim control As ucSchedule.ucSchedule = Schedule(host)
+            Assert.True(EnableBox(control).Checked)
+            Assert.Empty(Answering(Sub() control.Controls.Find("pbSchedule", True).OfType(Of Button).Single.PerformClick()))
         End Using
     End Sub
 
