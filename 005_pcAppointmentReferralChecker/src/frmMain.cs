@@ -49,8 +49,9 @@ namespace pcAppointmentReferralChecker
                     if (prompt == MsgBoxResult.Yes)
                     {
                         // Saving on close reuses the Save button handler, so both paths store the
-                        // same set of values.
+                        // same set of values. A failed save keeps the form open.
                         pbSaveSettings_Click(sender, e);
+                        e.Cancel = m_settingsChanged;
                     }
                     else if (prompt == MsgBoxResult.Cancel)
                     {
@@ -319,6 +320,7 @@ namespace pcAppointmentReferralChecker
                     object temp;
                     // get setting
                     temp = r.GetValue(valueName);
+                    r.Close();
                     // check for Nothing value
                     if (Information.IsNothing(temp))
                     {
@@ -403,8 +405,11 @@ namespace pcAppointmentReferralChecker
                 // indicate settings not changed
                 m_settingsChanged = false;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                // The settings stay marked as changed, so they can be saved again.
+                ExceptionManager.Publish(ex);
+                Interaction.MsgBox(ex.Message, MsgBoxStyle.OkOnly, null);
             }
         }
 
