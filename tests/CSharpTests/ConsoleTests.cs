@@ -40,7 +40,7 @@ namespace CSharpTests
         {
             string subject = "Overnight " + Guid.NewGuid().ToString("N");
             Settings(true, subject);
-            string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
+            string folder = StandIns.ProgramFolder("pcAppointmentCheckerConsole");
             VBTests.StandIns.MakeDatabase(folder,
                 "INSERT INTO DOCTOR VALUES (1, 'A1', 'Y'), (2, 'B2', 'Y'), (3, 'C3', 'Y'), (4, 'D4', 'N');" +
                 "INSERT INTO APPT VALUES ('Ann', " + At(1.4) + ", " + At(0) + ", 'desk', 1, 3, 'UR1', 0), ('Bob', " + At(5.4) + ", " + At(0) + ", 'desk', 2, 3, 'UR2', 0)," +
@@ -87,7 +87,7 @@ namespace CSharpTests
             Settings(false, subject);
             using (var settings = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"Software\ElsaRix\pc Appointment Referral Checker\ApplicationSettings", true))
                 settings.DeleteValue("OmitPractitioners");
-            string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
+            string folder = StandIns.ProgramFolder("pcAppointmentCheckerConsole");
             StandIns.Run(folder, "pcAppointmentCheckerConsole.exe");
             Assert.Contains("Practitioners omitted: </p>", File.ReadAllText(Path.Combine(folder, "pc Appointment Checker Results.htm")));
             Assert.Null(VBTests.StandIns.MailWithSubject(subject));
@@ -95,7 +95,7 @@ namespace CSharpTests
 
         static string OpenReport()
         {
-            string folder = StandIns.ProgramFolder("004_pcAppointmentCheckerConsole");
+            string folder = StandIns.ProgramFolder("pcAppointmentCheckerConsole");
             Environment.CurrentDirectory = folder;
             processor.OpenReportFile();
             return folder;

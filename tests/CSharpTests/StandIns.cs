@@ -45,7 +45,7 @@ namespace CSharpTests
         public static string ProgramFolder(string part)
         {
             string folder = Path.Combine(Path.GetTempPath(), "program-" + Guid.NewGuid().ToString("N"));
-            string built = Path.Combine(Root, part, "src", "bin", "Debug", "net48");
+            string built = Path.Combine(Root, part, "bin", "Debug", "net48");
             foreach (string file in Directory.GetFiles(built))
             {
                 Directory.CreateDirectory(folder);
