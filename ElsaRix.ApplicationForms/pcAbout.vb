@@ -1,6 +1,3 @@
-Imports ElsaRix.ApplicationForms.pcAvailableVersions
-
-
 ''' <summary>
 ''' Dialog wrapper around ucAbout. The host, SMTP server and licence key set here are passed
 ''' straight on to the control.

@@ -72,7 +72,6 @@ Public Class pcDiagnostics
             fs.WriteLine("")
             fs.WriteLine("Loaded Assemblies")
             fs.WriteLine("-----------------")
-            Dim AssemblyName As New System.Reflection.AssemblyName()
             ' Only assemblies already loaded into the current application domain are listed, not
             ' every referenced one.
             Dim assemblies() As System.Reflection.Assembly = System.Threading.Thread.GetDomain().GetAssemblies
@@ -82,7 +81,7 @@ Public Class pcDiagnostics
                 currentAssembly = assemblies(I)
                 ' WriteLine adds its own line break, so the extra CrLf leaves a blank line after
                 ' each entry.
-                fs.WriteLine(currentAssembly.GetName().Name.ToString & " Version - " & currentAssembly.GetName().Version.ToString & Chr(13) & Chr(10))
+                fs.WriteLine(currentAssembly.GetName().Name & " Version - " & currentAssembly.GetName().Version.ToString & Chr(13) & Chr(10))
             Next
 
             ' Closed before the prompt so the text is on disk before the viewer opens it.
@@ -111,13 +110,11 @@ Public Class pcDiagnostics
     Private Sub WriteRegistrySettings(ByVal keyName As String, ByVal fs As StreamWriter, ByVal location As Integer)
         ' Write out the user settings
         Try
-            Dim RegKey As RegistryKey, loc As String
+            Dim RegKey As RegistryKey
             If location = LocalMachine Then
                 RegKey = Registry.LocalMachine.OpenSubKey(keyName)
-                loc = "HKEY_LOCAL_MACHINE"
             Else
                 RegKey = Registry.CurrentUser.OpenSubKey(keyName)
-                loc = "HKEY_CURRENT_USER"
             End If
             printKey(RegKey, fs, location)
         Catch ex As Exception

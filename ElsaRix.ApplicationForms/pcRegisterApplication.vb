@@ -103,10 +103,10 @@ Partial Public Class pcRegisterApplication
 
 #Region "private methods"
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llPurchaseLink.LinkClicked
+    Private Sub llPurchaseLink_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llPurchaseLink.LinkClicked
         If CStr(e.Link.LinkData) Is Nothing Then Exit Sub
         If e.Link.LinkData <> "" Then System.Diagnostics.Process.Start(CStr(e.Link.LinkData + "?comp=" + m_MachineName))
-    End Sub 'LinkLabel1_LinkClicked
+    End Sub 'llPurchaseLink_LinkClicked
 
     Private Sub pbCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbCancel.Click
         m_isRegistered = False
@@ -143,10 +143,10 @@ Partial Public Class pcRegisterApplication
         End If
     End Sub 'pcRegisterApplication_Load
 
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llWebSite.LinkClicked
+    Private Sub llWebSite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llWebSite.LinkClicked
         If CStr(e.Link.LinkData) Is Nothing Then Exit Sub
         If e.Link.LinkData <> "" Then System.Diagnostics.Process.Start(CStr(e.Link.LinkData))
-    End Sub 'LinkLabel2_LinkClicked
+    End Sub 'llWebSite_LinkClicked
 
 #End Region
 

@@ -1,7 +1,6 @@
 Option Explicit On 
 Option Strict On
 
-Imports pcApplicationCore
 Imports System.drawing.Drawing2D
 
 Public Class pcSplash
@@ -274,8 +273,6 @@ Public Class pcSplash
         Dim OSVersion As pcOSVersion = New pcOSVersion()
         Dim availableVersion As String
 
-        availableVersion = ""
-
         m_MainForm = MainForm
         ' The main form stays disabled until the splash closes, in tmrSplash_Tick or
         ' MainProgramIsReady.
@@ -319,10 +316,8 @@ Public Class pcSplash
 
     Private Function GetLatestWebVersion(ByVal productName As String) As String
         Dim AvailFile As pcAvailableVersions = New pcAvailableVersions()
-        Dim availableVersion As String = ""
 
-        availableVersion = AvailFile.latestVersionOnWeb(productName)
-        Return availableVersion
+        Return AvailFile.latestVersionOnWeb(productName)
     End Function
 
     ''' <summary>
@@ -360,13 +355,13 @@ Public Class pcSplash
     End Sub
 
     Private Function GetGradienBrush(ByVal bgp As Rectangle, ByVal Color1 As Color, ByVal Color2 As Color) As System.Drawing.Brush
-        Dim lgBrush As Brush
+        Dim lgBrush As LinearGradientBrush
 
         ' An angle of 90 makes the gradient run from top to bottom.
         lgBrush = New LinearGradientBrush(bgp, Color1, Color2, 90.0F, True)
         ' The blend rises toward Color2 across the whole height and reaches 60% of Color2 at the
         ' bottom edge.
-        CType(lgBrush, LinearGradientBrush).SetBlendTriangularShape(1.0F, 0.6F)
+        lgBrush.SetBlendTriangularShape(1.0F, 0.6F)
 
         Return lgBrush
     End Function
@@ -447,15 +442,15 @@ Public Class pcSplash
 
                 If IsNothing(form.MdiParent) Then
                     ' Values are stored as strings and read back with CInt.
-                    regKey.SetValue("Left", CInt(form.Left).ToString())
-                    regKey.SetValue("Top", CInt(form.Top).ToString())
-                    regKey.SetValue("Width", CInt(form.Width).ToString())
-                    regKey.SetValue("Height", CInt(form.Height).ToString())
+                    regKey.SetValue("Left", form.Left.ToString())
+                    regKey.SetValue("Top", form.Top.ToString())
+                    regKey.SetValue("Width", form.Width.ToString())
+                    regKey.SetValue("Height", form.Height.ToString())
                 Else
-                    regKey.SetValue(form.Name & "-Left", CInt(form.Left).ToString())
-                    regKey.SetValue(form.Name & "-Top", CInt(form.Top).ToString())
-                    regKey.SetValue(form.Name & "-Width", CInt(form.Width).ToString())
-                    regKey.SetValue(form.Name & "-Height", CInt(form.Height).ToString())
+                    regKey.SetValue(form.Name & "-Left", form.Left.ToString())
+                    regKey.SetValue(form.Name & "-Top", form.Top.ToString())
+                    regKey.SetValue(form.Name & "-Width", form.Width.ToString())
+                    regKey.SetValue(form.Name & "-Height", form.Height.ToString())
                 End If
                 regKey.Close()
             Catch ex As Exception

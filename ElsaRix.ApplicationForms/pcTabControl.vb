@@ -27,7 +27,7 @@ Public Class pcTabControl
         ' clamped: past the end appends, below zero inserts first.
         Dim l As Integer
         Dim tempTab As System.Windows.Forms.TabPage
-        Dim temp As Integer
+        Dim insertAt As Integer
         Dim selectedBefore As System.Windows.Forms.TabPage = Me.SelectedTab
 
         'before insert -- current selected tab
@@ -40,11 +40,11 @@ Public Class pcTabControl
         'bounds of the existing tabs
 
         If position > Me.TabPages.Count Then
-            temp = Me.TabPages.Count
+            insertAt = Me.TabPages.Count
         ElseIf position < 0 Then
-            temp = 0
+            insertAt = 0
         Else
-            temp = position
+            insertAt = position
         End If
 
         'add the tab to the end
@@ -55,12 +55,12 @@ Public Class pcTabControl
         'the new tab, each time removing one tab then
         'adding it at the end -- in essence FIFO of
         'tabs that need to be moved
-        If temp < Me.TabPages.Count - 1 Then
+        If insertAt < Me.TabPages.Count - 1 Then
             ' Runs once for each tab behind the target. With A,B,C and a new D at 1, the list is
             ' A,B,C,D; moving B and then C to the end gives A,D,B,C.
-            For l = temp To Me.TabPages.Count - 2
+            For l = insertAt To Me.TabPages.Count - 2
                 'take the tab that needs to be moved
-                tempTab = Me.TabPages.Item(temp)
+                tempTab = Me.TabPages.Item(insertAt)
 
                 'remove it from the list
                 Me.TabPages.Remove(tempTab)

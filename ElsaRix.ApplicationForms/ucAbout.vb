@@ -1,5 +1,4 @@
 Imports System.Drawing.Drawing2D
-Imports ElsaRix.DotNetFramework
 
 
 Public Class ucAbout
@@ -30,28 +29,23 @@ Public Class ucAbout
 #Region "Licencing and Version checking"
     Private Function GetLatestWebVersion(ByVal productName As String) As String
         Dim availVersion As New pcAvailableVersions
-        Dim latestversion As String = ""
 
-        latestversion = availVersion.latestVersionOnWeb(productName)
-        Return latestversion
+        Return availVersion.latestVersionOnWeb(productName)
     End Function
 
 #End Region
     Private Sub vGetAssemblyInformation()
         Dim currAssembly As System.Reflection.Assembly
-        Dim currAssemblyName As System.Reflection.AssemblyName
         Dim currItem As ListViewItem
         Dim assemblies() As System.Reflection.Assembly
         Dim counter As Integer
-        currAssemblyName = New System.Reflection.AssemblyName
 
         ' This lists only the assemblies loaded in the current AppDomain at this moment. The list
         ' sorts them by name.
         assemblies = System.Threading.Thread.GetDomain().GetAssemblies()
-        currAssembly = Nothing
         For counter = 0 To assemblies.Length - 1
-            currAssembly = CType(assemblies(counter), System.Reflection.Assembly)
-            Dim assemblyExplanation() As String = {currAssembly.GetName.Name.ToString, currAssembly.GetName.Version.ToString}
+            currAssembly = assemblies(counter)
+            Dim assemblyExplanation() As String = {currAssembly.GetName.Name, currAssembly.GetName.Version.ToString}
             currItem = New ListViewItem(assemblyExplanation)
             lvAssemblies.Items.Add(currItem)
         Next
@@ -60,7 +54,7 @@ Public Class ucAbout
     ''' Load supplies the application's own name and version, a blank licence and no OK button. A
     ''' consumer's ShowAboutBox call only takes effect if it comes before Load.
     ''' </summary>
-    Private Sub pcAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ShowAboutBox(ParentForm, Application.ProductVersion, Application.ProductName, "", False)
     End Sub
 
@@ -169,7 +163,6 @@ Public Class ucAbout
 
 
         ' This routine only needs to be run once.
-        latestWebVers = ""
         ' Runs only once per control instance, so the first call's arguments win and any later
         ' ShowAboutBox call is ignored.
         If fProcessed = False Then
