@@ -19,9 +19,6 @@ Public Module SQL
         Dim oReferrals As New DataSet
         Dim myCommand As OleDb.OleDbDataAdapter
         Dim mysql As String = ""
-        Dim strWith As String
-        strWith = ""
-        Dim sqlStr As String = ""
 
         Try
             mysql = " SELECT RefID, PatientNo, RefDrID, Name, ProvNo, Address, RefDate, Period, NonStdText, RefToDate, RefToDr, LockID, Deleted, DTS, UserID, RefType, DVA_REPORT_ISSUED, ROW_VERSION, REF_HIST.RefType"
@@ -53,9 +50,6 @@ Public Module SQL
         Dim oAppointments As New DataSet
         Dim myCommand As OleDb.OleDbDataAdapter
         Dim mysql As String = ""
-        Dim strWith As String
-        strWith = ""
-        Dim sqlstring As String = ""
 
         Dim Drs As String()
         Dim Dr As String

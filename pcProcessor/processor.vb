@@ -1,7 +1,6 @@
 Imports ElsaRix.ApplicationForms
 Imports Microsoft.ApplicationBlocks.ExceptionManagement
 Imports System.IO
-Imports ElsaRix.pcForms
 Imports Microsoft.Win32
 Imports System.Reflection
 Imports System.Drawing
@@ -58,8 +57,7 @@ Public Module processor
     ''' returns the last valid referral (if any) a patient has with a particular practitioner for a give appointment date.
     ''' </summary>
     Public Function lastValidReferral(ByVal AppointmentDate As Date, ByVal PatientID As Integer, ByVal Practitioner As String) As processor.Referral
-        Dim r As pcProcessor.processor.Referral = Nothing
-        r = New processor.Referral
+        Dim r As New processor.Referral
         Dim R1 As DataRow
         ' No rows returns Nothing, which for a Structure is a Referral with every field at its
         ' default. Callers cannot test the result with Is Nothing.
@@ -128,7 +126,6 @@ Public Module processor
     End Function
     Public Function hasValidReferral(ByVal patientId As String, ByVal appointmentDate As Date, _
                                      ByVal practitionerID As String) As Boolean
-        Dim validRef As New processor.Referral
         ' The first row that is type 3, has a null RefToDate, or ends after the appointment
         ' decides the result. Rows ending on or before the appointment are passed over.
         For Each r As DataRow In SQL.getReferralsDS(patientId, practitionerID).Tables(0).Rows
@@ -282,19 +279,16 @@ Public Module processor
         IO.File.WriteAllLines(HTMLFileName, lines)
     End Sub
     Public Function HTMLColour(ByVal colour As Color) As String
-        Dim ColorString As String = ColorTranslator.ToHtml(colour)
-        Return ColorString
+        Return ColorTranslator.ToHtml(colour)
     End Function
     Public Function HTMLColour(ByVal colour As String) As String
-        Dim ColorString As String = ColorTranslator.ToHtml(Color.FromName(colour))
-        Return ColorString
+        Return ColorTranslator.ToHtml(Color.FromName(colour))
     End Function
     Public Sub PopulateHTMLReportHeader(ByVal RegisteredTo As String, ByVal RegistrationKey As String, _
                                        ByVal applicationName As String)
         Dim VersionAvailable As String
         Dim mdwInfo As New MDW.MDW
-        VersionAvailable = ""
-        Dim myVersionnumber As String = ""
+        Dim myVersionnumber As String
         ' Each colour fills two placeholders, one for rows and one for the footer.
         AddReportEntry(sr, hr, BackupReport, "Processor", m_HighlightColour, 0, False, , , "rowwarningcolour")
         AddReportEntry(sr, hr, BackupReport, "Processor", m_HighlightColour, 0, False, , , "highlightfootercolour")
@@ -333,7 +327,7 @@ Public Module processor
                               Optional ByVal tracing As Boolean = False, Optional ByVal Bookmark As String = "", _
                               Optional ByVal style As String = "", Optional ByVal isHTMLCode As Boolean = False)
         Dim st As New StackTrace
-        Dim sf As New StackFrame
+        Dim sf As StackFrame
         Dim source As String = ""
         If IsNothing(sr) Or IsNothing(hr) Then Err.Raise(2002, "AddReportEntry", "Error adding report entry, null file handle passed. ") : Exit Sub
         Dim i As Integer
@@ -606,13 +600,10 @@ Public Module processor
 
     Private Function GetLatestWebVersion(ByVal productName As String) As String
         Dim newVersions As New ElsaRix.ApplicationForms.pcAvailableVersions
-        Dim VersionAvailable As String = ""
-        VersionAvailable = newVersions.latestVersionOnWeb(productName)
-        Return VersionAvailable
+        Return newVersions.latestVersionOnWeb(productName)
     End Function
     Private Function myVersion(ByVal applicationName As String) As String
         Try
-            Dim FullName As AssemblyName = New AssemblyName()
             Dim FullAssemblyList As [Assembly]() = System.Threading.Thread.GetDomain().GetAssemblies()
             Dim EachAssembly As [Assembly] = Nothing
             Dim q As Integer
