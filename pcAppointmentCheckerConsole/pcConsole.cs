@@ -36,15 +36,13 @@ namespace pcAppointmentCheckerConsole
                 // the closing markup.
                 pcProcessor.processor.outputHTMLTrailer();
 
-                ArrayList RptLines2 = new ArrayList();
-                String RptLine;
+                ArrayList reportLines = new ArrayList();
                 // The report is read back by the same relative file name, so the working directory
                 // must be the one where OpenReportFile wrote it.
                 string[] lines = System.IO.File.ReadAllLines("pc Appointment Checker Results.htm");
                 foreach (string line in lines)
                 {
-                    RptLine = line;
-                    RptLines2.Add(RptLine);
+                    reportLines.Add(line);
                 }
 
                 // Email report file if pcOption enables it
@@ -52,7 +50,7 @@ namespace pcAppointmentCheckerConsole
                 {
                     // Mail is sent only when gSendEmail is set. Otherwise the report exists only
                     // as the file on disk.
-                    pcProcessor.processor.SendMailOneAttachment(pcProcessor.processor.gsFrom, pcProcessor.processor.gsTo, pcProcessor.processor.gsSubject, RptLines2, "", pcProcessor.processor.gsCC, pcProcessor.processor.gsBCC, pcProcessor.processor.gsSMTPServer, true);
+                    pcProcessor.processor.SendMailOneAttachment(pcProcessor.processor.gsFrom, pcProcessor.processor.gsTo, pcProcessor.processor.gsSubject, reportLines, "", pcProcessor.processor.gsCC, pcProcessor.processor.gsBCC, pcProcessor.processor.gsSMTPServer, true);
                 }
 
             }
@@ -78,20 +76,18 @@ namespace pcAppointmentCheckerConsole
             try
             {
 
-                ArrayList RptLines2 = new ArrayList();
-                String RptLine;
+                ArrayList reportLines = new ArrayList();
                 pcProcessor.processor.hr.Close();
                 string[] lines = System.IO.File.ReadAllLines("pc Appointment Checker Results.htm");
                 foreach (string line in lines)
                 {
-                    RptLine = line;
-                    RptLines2.Add(RptLine);
+                    reportLines.Add(line);
                 }
 
                 // Email report file if pcOption enables it
                 if (pcProcessor.processor.gSendEmail)
                 {
-                    pcProcessor.processor.SendMailOneAttachment(pcProcessor.processor.gsFrom, pcProcessor.processor.gsTo, pcProcessor.processor.gsSubject, RptLines2, "", pcProcessor.processor.gsCC, pcProcessor.processor.gsBCC, pcProcessor.processor.gsSMTPServer, true);
+                    pcProcessor.processor.SendMailOneAttachment(pcProcessor.processor.gsFrom, pcProcessor.processor.gsTo, pcProcessor.processor.gsSubject, reportLines, "", pcProcessor.processor.gsCC, pcProcessor.processor.gsBCC, pcProcessor.processor.gsSMTPServer, true);
                 }
 
 
@@ -118,11 +114,7 @@ namespace pcAppointmentCheckerConsole
         {
             try
             {
-                ArrayList r_list = new ArrayList();
-
                 pcProcessor.processor.PopulateHTMLReportHeader(pcProcessor.processor.m_username, pcProcessor.processor.m_LicenceKey, "pcAppointmentCheckerConsole");
-
-                DateTime startTime = DateTime.Now;
 
                 // Only single-day processing with configuration 0 is used, and the string returned
                 // by ProcessResults is not used.
@@ -316,17 +308,11 @@ namespace pcAppointmentCheckerConsole
         private static void createOutputLine(DataRow row)
         {
             DateTime rowDate;
-            String strLine;
             pcProcessor.processor.Referral currentReferral;
             String strClass;
-            String strLineRefEndDate;
+            String cellText;
             try
             {
-                strLine = "";
-                strLineRefEndDate = "";
-                strClass = "";
-                currentReferral = new pcProcessor.processor.Referral();
-
                 rowDate = Microsoft.VisualBasic.CompilerServices.Conversions.ToDate(row["when"]);
 
                 strClass = "Row";
@@ -347,19 +333,16 @@ namespace pcAppointmentCheckerConsole
                 pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<tr>", 1, false, false, false, "", "", true);
 
                 // Six non-breaking spaces keep the patient column padded in the HTML table.
-                strLineRefEndDate = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(Microsoft.VisualBasic.CompilerServices.Operators.AddObject(row["Descrip"], "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"));
-                strLine = strLineRefEndDate + "     ";
-                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + strLineRefEndDate + "</td>", 1, false, false, false, "", "", true);
+                cellText = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(Microsoft.VisualBasic.CompilerServices.Operators.AddObject(row["Descrip"], "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;"));
+                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
                 
 
-                strLineRefEndDate = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["When"]);
-                strLine = strLineRefEndDate;
-                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + strLineRefEndDate + "</td>", 1, false, false, false, "", "", true);
+                cellText = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["When"]);
+                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
                 
 
-                strLineRefEndDate = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["WithDr"]);
-                strLine = strLineRefEndDate;
-                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + strLineRefEndDate + "</td>", 1, false, false, false, "", "", true);
+                cellText = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["WithDr"]);
+                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
 
 
                 // get last valid referral date for patient          
@@ -369,31 +352,30 @@ namespace pcAppointmentCheckerConsole
                 if (DateTime.Compare(currentReferral.RefToDate,DateTime.MinValue) == 0)
                 {
                     //no valid referral found
-                    strLineRefEndDate  = "No current referrals to " + Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["WithDr"]) + " exist for this patient.";
+                    cellText  = "No current referrals to " + Microsoft.VisualBasic.CompilerServices.Conversions.ToString(row["WithDr"]) + " exist for this patient.";
                     
                 }
                 else if (DateTime.Compare(currentReferral.RefToDate, DateTime.Now) < 0)
                 {
-                    strLineRefEndDate = currentReferral.RefToDate.ToShortDateString() + " (Expired)";
+                    cellText = currentReferral.RefToDate.ToShortDateString() + " (Expired)";
                 }
                 else
                 {
                     //valid referral found
-                    strLineRefEndDate = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(currentReferral.RefToDate);
+                    cellText = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(currentReferral.RefToDate);
                 }
-                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + strLineRefEndDate + "</td>", 1, false, false, false, "", "", true);
+                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
                 // A missing referring doctor writes an empty cell so the row still has five
                 // columns.
                 if (Microsoft.VisualBasic.Information.IsNothing(currentReferral.RefDrName))
                 {
-                    strLineRefEndDate = "";
+                    cellText = "";
                 }
                 else
                 {
-                    strLineRefEndDate = currentReferral.RefDrName;
+                    cellText = currentReferral.RefDrName;
                 }
-                strLine = strLineRefEndDate;
-                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + strLineRefEndDate + "</td>", 1, false, false, false, "", "", true);
+                pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
 
                 pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "</tr>", 1, false, false, false, "", "", true);
 
