@@ -45,7 +45,7 @@ namespace pcAppointmentReferralChecker
                 // ask user to save settings
                 if (m_settingsChanged == true)
                 {
-                    MsgBoxResult prompt = Interaction.MsgBox("Do you wish to save your settings?", MsgBoxStyle.OkCancel | MsgBoxStyle.AbortRetryIgnore | MsgBoxStyle.Question, "Save settings");
+                    MsgBoxResult prompt = Interaction.MsgBox("Do you wish to save your settings?", MsgBoxStyle.YesNoCancel | MsgBoxStyle.Question, "Save settings");
                     if (prompt == MsgBoxResult.Yes)
                     {
                         // Saving on close reuses the Save button handler, so both paths store the
@@ -79,17 +79,17 @@ namespace pcAppointmentReferralChecker
         private void frmMain_Load(object sender, EventArgs e)
         {
             Color colour;
-            ElsaRix.ApplicationForms.pcOSVersion m_osver;
+            ElsaRix.ApplicationForms.pcOSVersion osVersion;
             try
             {
                 // set platform colours
-                m_osver = new ElsaRix.ApplicationForms.pcOSVersion();
+                osVersion = new ElsaRix.ApplicationForms.pcOSVersion();
 
                 // set form reference
                 mainForm = this;
 
                 // check platform version and set colour accordingly
-                if (m_osver.IsRunningOnXP())
+                if (osVersion.IsRunningOnXP())
                 {
                     // using window colour
                     colour = SystemColors.Window;
@@ -202,24 +202,24 @@ namespace pcAppointmentReferralChecker
                     email = null;
 
                     // overnight schedule tab
-                    ucSchedule.ucSchedule m_sched = this.UcSchedule1;
+                    ucSchedule.ucSchedule schedule = this.UcSchedule1;
                     // note setting task application name deinfess task in scheduler
                     // if change application name task will not be found
                     // likewise choice of task name will also define the schedule task
                     // DO NOT change either
-                    m_sched.TaskApplicationName = "pcAppointmentCheckerConsole.exe";
-                    m_sched.TaskComment = "pc Appointment Refferal Checker Overnight report";
+                    schedule.TaskApplicationName = "pcAppointmentCheckerConsole.exe";
+                    schedule.TaskComment = "pc Appointment Refferal Checker Overnight report";
                     // The task creator is the Windows account running this settings tool.
-                    m_sched.TaskCreator = Environment.UserName;
-                    m_sched.TaskName = "pc Appointment Checker";
-                    m_sched.TaskParameters = "";
+                    schedule.TaskCreator = Environment.UserName;
+                    schedule.TaskName = "pc Appointment Checker";
+                    schedule.TaskParameters = "";
                     // The task runs with the folder this tool was started from as its working
                     // directory.
-                    m_sched.TaskWorkingDirectory = Application.StartupPath;
-                    m_sched.HelpProvider = this.HelpProvider1;
+                    schedule.TaskWorkingDirectory = Application.StartupPath;
+                    schedule.HelpProvider = this.HelpProvider1;
                     // Only the local reference is cleared; the schedule control keeps its task
                     // settings.
-                    m_sched = null;
+                    schedule = null;
 
                     // This is only reached once every tab has been filled, so the splash is
                     // released when the form is ready to use.
