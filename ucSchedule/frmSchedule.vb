@@ -35,7 +35,7 @@ Public Class frmSchedule
         ' Only the first trigger is read, and the task must have at least one. The branch is
         ' picked by the trigger's runtime type name, so any other trigger type leaves the controls
         ' at their designer defaults.
-        Select Case (CStr(m_schedule.Item(0).GetType().Name.ToString))
+        Select Case m_schedule.Item(0).GetType().Name
             Case "DailyTrigger"
                 grDaily.Visible = True
                 grWeekly.Visible = False
@@ -98,7 +98,7 @@ Public Class frmSchedule
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbOK.Click
+    Private Sub pbOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbOK.Click
         Select Case CStr(cbFreqency.SelectedItem)
             Case "Daily"
                 ' Clear then Add means the edited trigger replaces every trigger on the task, not
