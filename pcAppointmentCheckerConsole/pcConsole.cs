@@ -97,7 +97,7 @@ namespace pcAppointmentCheckerConsole
 
                 // hr may already be null here, and writing an entry through it would throw again
                 // inside the handler.
-                if (!Microsoft.VisualBasic.Information.IsNothing(pcProcessor.processor.hr))
+                if (pcProcessor.processor.hr != null)
                 {
                     pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "sendReportViaEmail", Ex.Message, 2, true, false, false, "", "", false);
                 }
@@ -367,7 +367,7 @@ namespace pcAppointmentCheckerConsole
                 pcProcessor.processor.AddReportEntry(ref pcProcessor.processor.sr, ref pcProcessor.processor.hr, ref pcProcessor.processor.BackupReport, "ProcessResults", "<td class='" + strClass + "'>" + cellText + "</td>", 1, false, false, false, "", "", true);
                 // A missing referring doctor writes an empty cell so the row still has five
                 // columns.
-                if (Microsoft.VisualBasic.Information.IsNothing(currentReferral.RefDrName))
+                if (currentReferral.RefDrName == null)
                 {
                     cellText = "";
                 }

@@ -305,7 +305,7 @@ namespace pcAppointmentReferralChecker
                 // OpenSubKey opens the key read-only and returns null when it does not exist. Each
                 // SubKey ("Window", "ApplicationSettings") is a child of the same product key.
                 r = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\\ElsaRix\\pc Appointment Referral Checker\\" + SubKey);
-                if (Information.IsNothing(r) == true)
+                if (r == null)
                 {
                     // key does not exist so create it
                     if (pcProcessor.processor.CreateApplicationKey(SubKey, valueName) == false)
@@ -317,12 +317,12 @@ namespace pcAppointmentReferralChecker
                 }
                 else
                 {
-                    object temp;
+                    object storedValue;
                     // get setting
-                    temp = r.GetValue(valueName);
+                    storedValue = r.GetValue(valueName);
                     r.Close();
                     // check for Nothing value
-                    if (Information.IsNothing(temp))
+                    if (storedValue == null)
                     {
                         // setting default value
                         valueSetting = defaultSetting;
@@ -330,7 +330,7 @@ namespace pcAppointmentReferralChecker
                     else
                     {
                         // setting preset value
-                        valueSetting = temp;
+                        valueSetting = storedValue;
                     }
                 }
             }
