@@ -10,9 +10,9 @@ Public Class pcEmail
     ''' through the String overload.
     ''' </summary>
     Public Sub SendMailOneAttachment(ByVal From As String, ByVal sendTo As String, ByVal Subject As String, ByVal Body As ArrayList, Optional ByVal AttachmentFile As String = "", Optional ByVal CC As String = "", Optional ByVal BCC As String = "", Optional ByVal SMTPServer As String = "", Optional ByVal isHTML As Boolean = False)
-        Dim bodystr As String = "", link As String
-        For Each link In body
-            bodystr = bodystr & link & ControlChars.CrLf
+        Dim bodystr As String = "", line As String
+        For Each line In body
+            bodystr = bodystr & line & ControlChars.CrLf
         Next
         SendMailOneAttachment(From, sendTo, Subject, bodystr, AttachmentFile, CC, BCC, SMTPServer, isHTML)
     End Sub

@@ -214,12 +214,12 @@ Public Module processor
                     Err.Raise(2006, "Get application setting", "Unable to retrieve setting - " & valueName)
                 End If
             Else
-                Dim ValueSettingString As Object = regkey.GetValue(valueName)
+                Dim storedValue As Object = regkey.GetValue(valueName)
                 ' An absent value gives the caller's default, Nothing when none is passed.
-                If IsNothing(ValueSettingString) Then
+                If IsNothing(storedValue) Then
                     valueSetting = defaultSetting
                 Else
-                    valueSetting = ValueSettingString
+                    valueSetting = storedValue
                 End If
                 regkey.Close()
             End If
