@@ -8,13 +8,17 @@ Public Class ucPractitioner
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        listPractitioners(ConfgurationId)
+
+    End Sub
+
+    Private Sub listPractitioners(ByVal configurationId As Integer)
         Dim pgDS As DataSet
         Dim hcnDBService As New HCN.HCN()
-        pgDS = hcnDBService.getPractitionerDataSet(ConfgurationId)
+        pgDS = hcnDBService.getPractitionerDataSet(configurationId)
         For Each dr As DataRow In pgDS.Tables(0).Rows
             clbPractitioner.Items.Add(dr("Practitioner") + " - " + dr("Name"))
         Next
-
     End Sub
 
     Public Function SelectedPractitioners() As Collection
@@ -35,9 +39,7 @@ Public Class ucPractitioner
             ' The constructor listed configuration 0; another configuration is listed anew.
             If Value <> m_CofigurationID Then
                 clbPractitioner.Items.Clear()
-                For Each dr As DataRow In New HCN.HCN().getPractitionerDataSet(Value).Tables(0).Rows
-                    clbPractitioner.Items.Add(dr("Practitioner") + " - " + dr("Name"))
-                Next
+                listPractitioners(Value)
             End If
             m_CofigurationID = Value
         End Set
