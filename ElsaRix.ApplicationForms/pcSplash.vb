@@ -272,6 +272,7 @@ Public Class pcSplash
     Private Sub vDisplaySplashScreen(ByVal MainForm As System.Windows.Forms.Form, ByVal ProductVersion As String, ByVal ProductName As String, ByVal LicenceDetails As String)
         Dim OSVersion As pcOSVersion = New pcOSVersion()
         Dim availableVersion As String
+        Dim isNewerOnWeb As Boolean
 
         m_MainForm = MainForm
         ' The main form stays disabled until the splash closes, in tmrSplash_Tick or
@@ -287,7 +288,8 @@ Public Class pcSplash
         availableVersion = GetLatestWebVersion(ProductName)
 
         ' "N/A" means no web version could be found. Versions compare part by part as numbers.
-        If (availableVersion <> "N/A") AndAlso New Version(ProductVersion) < New Version(availableVersion) Then
+        isNewerOnWeb = (availableVersion <> "N/A") AndAlso New Version(ProductVersion) < New Version(availableVersion)
+        If isNewerOnWeb Then
             ' Appends to the label's existing text.
             Me.lblUpgradeVersion.Text &= " (Version " & availableVersion & " available for download)"
         End If
@@ -306,7 +308,7 @@ Public Class pcSplash
         ' Paints the splash now, before the modal message box below blocks painting.
         Me.Refresh()
 
-        If Not availableVersion = "N/A" AndAlso New Version(ProductVersion) < New Version(availableVersion) Then
+        If isNewerOnWeb Then
             MsgBox("A newer version (" & availableVersion & ") is available for downloading", MsgBoxStyle.Information, "Upgrade available")
         End If
 
