@@ -38,6 +38,8 @@ Public Module StandIns
     ''' OLE DB stand-in's schema.sql, then the rows given, through Debian's sqlite3.
     ''' </summary>
     Public Sub MakeDatabase(ByVal folder As String, ByVal rows As String)
+        ' A database left in the built folder, as the README's own steps make one, is replaced.
+        File.Delete(Path.Combine(folder, "clinical-system.db"))
         Dim sqlite As New ProcessStartInfo("sqlite3", "clinical-system.db") With {.WorkingDirectory = folder, .UseShellExecute = False, .RedirectStandardInput = True}
         Using run As Process = Process.Start(sqlite)
             run.StandardInput.Write(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")) & rows)
